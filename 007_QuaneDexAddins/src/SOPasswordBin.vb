@@ -73,16 +73,16 @@ Public NotInheritable Class SOPasswordBin
         If _App.IsLoading Then Exit Sub
 
         With AddIn
-            .SupportsOptionCommand(AppOptionsCommand.SavePreferences, False)
-            .SupportsOptionCommand(AppOptionsCommand.SaveChanges, False)
-            .SupportsOptionCommand(AppOptionsCommand.AddinDevelopment, False)
-            .SupportsOptionCommand(AppOptionsCommand.Copy, hasItems And CanPaste)
-            .SupportsOptionCommand(AppOptionsCommand.Delete, hasItems And CanPaste)
-            .SupportsOptionCommand(AppOptionsCommand.Rename, hasItems And CanPaste)
-            .SupportsOptionCommand(AppOptionsCommand.Cut, hasItems And CanPaste)
-            .SupportsOptionCommand(AppOptionsCommand.Print, True)
-            .SupportsOptionCommand(AppOptionsCommand.SelectAll, (1 And CanPaste))
-            .SupportsOptionCommand(AppOptionsCommand.SpellCheck, False)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_SavePreferences, False)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_SaveChanges, False)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_AddinDevelopment, False)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Copy, hasItems And CanPaste)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Delete, hasItems And CanPaste)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Rename, hasItems And CanPaste)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Cut, hasItems And CanPaste)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Print, True)
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_SelectAll, (1 And CanPaste))
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_SpellCheck, False)
         End With
 
 
@@ -91,12 +91,12 @@ Public NotInheritable Class SOPasswordBin
 
         If Me.TextBox1.Focused Then
             Me.FindForm.KeyPreview = False
-            AddIn.SupportsOptionCommand(AppOptionsCommand.Find, False)
-            AddIn.SupportsOptionCommand(AppOptionsCommand.Paste, False)
+            AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Find, False)
+            AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Paste, False)
         End If
 
         ' Find ends up disabled on every path past the loading check, whichever control has focus.
-        AddIn.SupportsOptionCommand(AppOptionsCommand.Find, False)
+        AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Find, False)
 
     End Sub
 
@@ -119,17 +119,17 @@ Public NotInheritable Class SOPasswordBin
 
     Private Sub SOPasswordBin_Addin_OptionCommandRequest(ByVal t As SOAddInExtensionBase.SOAppOptionsCommandEnum) Handles MyBase.Addin_OptionCommandRequest
         Select Case t
-            Case AppOptionsCommand.AddinDevelopment, AppOptionsCommand.Rename And _App.FocusMode = SOPasswordBinApplication.EnumFocusMode.ListFocus
-            Case AppOptionsCommand.Copy
+            Case AppOptionsCommand.soaOptionsCMD_AddinDevelopment, AppOptionsCommand.soaOptionsCMD_Rename And _App.FocusMode = SOPasswordBinApplication.EnumFocusMode.ListFocus
+            Case AppOptionsCommand.soaOptionsCMD_Copy
 
-            Case AppOptionsCommand.Cut And _App.FocusMode = SOPasswordBinApplication.EnumFocusMode.ListFocus
+            Case AppOptionsCommand.soaOptionsCMD_Cut And _App.FocusMode = SOPasswordBinApplication.EnumFocusMode.ListFocus
 
-            Case AppOptionsCommand.Paste
-            Case AppOptionsCommand.Delete And _App.FocusMode = SOPasswordBinApplication.EnumFocusMode.ListFocus
-            Case AppOptionsCommand.Print
-            Case AppOptionsCommand.SelectAll
-            Case AppOptionsCommand.Undo
-            Case AppOptionsCommand.SmartComplete
+            Case AppOptionsCommand.soaOptionsCMD_Paste
+            Case AppOptionsCommand.soaOptionsCMD_Delete And _App.FocusMode = SOPasswordBinApplication.EnumFocusMode.ListFocus
+            Case AppOptionsCommand.soaOptionsCMD_Print
+            Case AppOptionsCommand.soaOptionsCMD_SelectAll
+            Case AppOptionsCommand.soaOptionsCMD_Undo
+            Case AppOptionsCommand.soaOptionsCMD_SmartComplete
         End Select
 
         _App.UpdateTitle()
@@ -145,7 +145,7 @@ Public NotInheritable Class SOPasswordBin
         btnRemove.Enabled = False
         btnEditLink.Enabled = False
 
-        AddIn.SupportsOptionCommand(AppOptionsCommand.Find, True)
+        AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Find, True)
     End Sub
 
     Private Sub ToolBar1_ButtonClick(ByVal z As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles _
@@ -208,23 +208,23 @@ Public NotInheritable Class SOPasswordBin
 #Region "Menu"
 
     Private Sub MenuItemPaste_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemPaste.Click
-        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.Paste)
+        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Paste)
     End Sub
 
     Private Sub MenuItemDelete_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemDelete.Click
-        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.Delete)
+        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Delete)
     End Sub
 
     Private Sub MenuItemCopy_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemCopy.Click
-        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.Copy)
+        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Copy)
     End Sub
 
     Private Sub MenuItemCut_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemCut.Click
-        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.Cut)
+        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Cut)
     End Sub
 
     Private Sub MenuItemSelectAll_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemSelectAll.Click
-        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.SelectAll)
+        SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_SelectAll)
     End Sub
 #End Region
 
@@ -260,8 +260,8 @@ Public NotInheritable Class SOPasswordBin
 
     Private Sub TextBox1_GotFocus(ByVal z As System.Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
         AddIn.SetFocus()
-        AddIn.SupportsOptionCommand(AppOptionsCommand.Find, False)
-        AddIn.SupportsOptionCommand(AppOptionsCommand.Paste, False)
+        AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Find, False)
+        AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Paste, False)
     End Sub
 
 

@@ -341,7 +341,7 @@ Public Class SOPasswordBinApplication
         dt.TableName = "PasswordBinCredentials"
 
         With dt.Columns
-            .Add(h.CreateColumn("Credentials", SODataTypeEnum.sodtmMemo))
+            .Add(h.CreateColumn("Credentials", SODataTypeEnum.sodtEnumMemo))
         End With
 
         nr = dt.NewRow
@@ -362,9 +362,9 @@ Public Class SOPasswordBinApplication
                 .TableName = "Subject"
                 ' Subject must stay the first column because LoadState reads it by position, not
                 ' by name.
-                .Columns.Add(h.CreateColumn("Subject", SODataTypeEnum.sodtmText))
-                .Columns.Add(h.CreateColumn("SortDirection", SODataTypeEnum.sodtmNumber))
-                .Columns.Add(h.CreateColumn("SortBy", SODataTypeEnum.sodtmNumber))
+                .Columns.Add(h.CreateColumn("Subject", SODataTypeEnum.sodtEnumString))
+                .Columns.Add(h.CreateColumn("SortDirection", SODataTypeEnum.sodtEnumInteger))
+                .Columns.Add(h.CreateColumn("SortBy", SODataTypeEnum.sodtEnumInteger))
                 nr = .NewRow()
             End With
 
@@ -384,7 +384,7 @@ Public Class SOPasswordBinApplication
             dt = New DataTable
             With dt
                 .TableName = "Secret"
-                .Columns.Add(h.CreateColumn("Secret", SODataTypeEnum.sodtmText))
+                .Columns.Add(h.CreateColumn("Secret", SODataTypeEnum.sodtEnumString))
                 nr = .NewRow()
             End With
 

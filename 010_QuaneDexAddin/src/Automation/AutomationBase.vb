@@ -89,7 +89,7 @@ Namespace Automation
 
     Public Class SOWorkspaceAutomation
         Private _AddinRef As Addin.Core.SOAddInExtensionWorkspace
-        Private _c As New Collections.Specialized.NameValueCollection
+        Private _c As New System.Collections.Specialized.NameValueCollection
 
         ''' <summary>
         ''' Walks from c up to u, prepending each control's index in its parent. A control that is

@@ -51,6 +51,10 @@ Public Class SOAddInExtensionBase
         soaOptionsCMD_Rename = 130 'Rename either the Selected or Active node.
         soaOptionsCMD_Property = 140 'Control currently only provides the UserState object as a place for plug-ins to save user data.  The idea behind Property is to load the plug-ins' user interface for tweaking data values.
         soaOptionsCMD_FindReplace = 170 'Upon enabling by the plug-in, the current Find/Replace is enabled.
+        soaOptionsCMD_SavePreferences = 150 'Saves the add-in's preferences.
+        soaOptionsCMD_SaveChanges = 160 'Saves the pending changes of the active document.
+        soaOptionsCMD_AddinDevelopment = 180 'Add-in development tools.
+        soaOptionsCMD_SmartComplete = 190 'Completes the text being typed.
     End Enum
 
     ''' <summary>

@@ -45,6 +45,7 @@ Namespace Interfaces
     ''' The values are spaced 1000 apart and do not follow declaration order of any other list.
     ''' </summary>
     Public Enum SOAddinType
+        SOAddin_DoesNotExist = 0
         SOAddin_Workspace = 1000
         SOAddin_Export = 2000
         SOAddin_Import = 3000

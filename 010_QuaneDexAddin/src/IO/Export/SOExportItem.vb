@@ -11,7 +11,7 @@ Namespace IO.Export
 ''' leaves unset keeps its default value.
 ''' </summary>
 Public Class SOExportItem
-    Public NodeData As Data.DataTable
+    Public NodeData As System.Data.DataTable
     Public NodeKey As String
     Public NodeTitle As String
     Public AddinKey As String
