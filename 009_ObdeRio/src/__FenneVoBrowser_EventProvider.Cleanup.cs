@@ -15,17 +15,26 @@ namespace ObdeRio
         {
             lock (this)
             {
-                if (m_ConnectionPoint == null)
+                // Cleanup also runs from the finalizer, where an exception would end the process,
+                // so a connection point that fails to let go is left as it is.
+                try
                 {
-                    return;
+                    if (m_ConnectionPoint == null)
+                    {
+                        return;
+                    }
+                    foreach (__FenneVoBrowser_SinkHelper sinkHelper in m_aEventSinkHelpers)
+                    {
+                        m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint = m_ConnectionPoint;
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(connectionPoint);
                 }
-                foreach (__FenneVoBrowser_SinkHelper sinkHelper in m_aEventSinkHelpers)
+                catch (System.Exception)
                 {
-                    m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                 }
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
-                m_ConnectionPoint = null;
-                m_aEventSinkHelpers = null;
             }
         }
     }
