@@ -71,9 +71,10 @@ Public Class SOAddInExtensionWorkspace
         Controller.SetFocus()
     End Sub
     Public Function OpenNodeLink(ByVal e As SONodeLinkArgument) As Boolean
-        ' Links are always opened with IsActive set to True.
+        ' IsActive starts True; the controller's handler sets it ByRef to the outcome.
         Dim IsActive As Boolean = True
-        Return Controller.OpenNodeLink(e, IsActive)
+        Controller.OpenNodeLink(e, IsActive)
+        Return IsActive
     End Function
     ''' <summary>
     ''' DefaultValue only reaches the getter; writes ignore it.

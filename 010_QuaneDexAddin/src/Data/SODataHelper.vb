@@ -116,12 +116,16 @@ Namespace Data
                 If d.Tables(d.Tables.Count - 1).TableName.IndexOf("SOSYS_") > -1 Then
                     TName = d.Tables(d.Tables.Count - 1).TableName.Replace("SOSYS_", "")
                     dt = d.Tables(d.Tables.Count - 1)
+                    ' A column that holds rows cannot change its type, so the types go on an empty
+                    ' copy of the schema, which then reads the data again.
+                    d = d.Clone()
                     For Each dc In d.Tables(TName).Columns
                         ' The type numbers come back from XML as text and are converted to the
                         ' enum before being mapped to a .NET type.
                         dc.DataType = ConvertDataType(CType(dt.Rows(0).Item(dc.ColumnName), SODataTypeEnum))
                     Next
                     d.Tables.Remove(d.Tables(d.Tables.Count - 1).TableName)
+                    d.ReadXml(New System.IO.StringReader(xml), XmlReadMode.IgnoreSchema)
                 End If
 
             Catch

@@ -21,7 +21,7 @@ Public Class SOController
     Public Event OnActiveNodeTitleRequest(ByRef Title As String)
     Public Event OnOptionCommandRequestForAddin(ByVal e As QuaneDex.Addin.Core.SOAddInExtensionBase.SOAppOptionsCommandEnum)
     Public Event OnHostOpenNodeLinkRequest(ByVal e As SONodeLinkArgument, ByRef Success As Boolean)
-    Public Event OnWebProxyRequest(ByVal e As System.Net.WebProxy)
+    Public Event OnWebProxyRequest(ByRef e As System.Net.WebProxy)
     Public Event OnApplicationVariable(ByVal e As QuaneDex.Addin.Core.SOAddInExtensionBase.SOApplicationVariable, ByRef [var] As String)
     Public Event AddinEnd()
     Public Event OnAddinStatusChange(ByVal Text As String)

@@ -216,9 +216,9 @@ Namespace IO
 
                 ' Measuring with the same font, box and format as DrawString gives the number of
                 ' characters that fit on this page.
-                ev.Graphics.MeasureString(Mid(strText, UpgradeZeros(PrintedChars)), Font, New SizeF(lMaxCharsInsideMargins, lMaxPrintableHeight), strfmt, ActuallyPrintedChars, LinesPrinted)
+                ev.Graphics.MeasureString(Mid(strText, PrintedChars + 1), Font, New SizeF(lMaxCharsInsideMargins, lMaxPrintableHeight), strfmt, ActuallyPrintedChars, LinesPrinted)
 
-                ev.Graphics.DrawString(Mid(strText, UpgradeZeros(PrintedChars)), Font, Brushes.Black, r, strfmt)
+                ev.Graphics.DrawString(Mid(strText, PrintedChars + 1), Font, Brushes.Black, r, strfmt)
 
                 ' HasMorePages stays True while characters remain. Resetting to 0 lets the next
                 ' print or preview start from the beginning.
@@ -231,17 +231,6 @@ Namespace IO
                 End If
             End If
         End Sub
-
-        ''' <summary>
-        ''' Mid positions are 1-based and a start of 0 throws, so the first page maps 0 to 1.
-        ''' </summary>
-        Private Function UpgradeZeros(ByVal Input As Integer) As Integer
-            If Input = 0 Then
-                Return 1
-            Else
-                Return Input
-            End If
-        End Function
 
 #End Region
 
