@@ -268,6 +268,25 @@ Public Class HTMLEditorControl
     End Property
 
 
+    Private Const PageSetupKey As String = "Software\Microsoft\Internet Explorer\PageSetup"
+
+    ''' <summary>
+    ''' Puts the browser's standard page header and footer back.
+    ''' </summary>
+    Private Sub ResetPrintSettings()
+        Registry(PageSetupKey, "header") = "&w&bPage &p of &P"
+        Registry(PageSetupKey, "footer") = "&u&b&d"
+    End Sub
+
+    ''' <summary>
+    ''' Blanks the page header and footer for the next print unless PrintFooterHeader asks for them.
+    ''' </summary>
+    Private Sub RemovePrintSettings()
+        If PrintFooterHeader Then Exit Sub
+        Registry(PageSetupKey, "header") = ""
+        Registry(PageSetupKey, "footer") = ""
+    End Sub
+
     Public Sub Print()
         RemovePrintSettings()
         Try
