@@ -1,26 +1,6 @@
 ' J12-J14, J16: printing, workspace automation, the spell-check wrapper and the utility class.
 Public Class FormsTests
 
-    ''' <summary>Runs answer on the first modal window that opens while show runs.</summary>
-    Friend Shared Sub AnswerDialog(answer As Action(Of Form), show As Action)
-        Dim timer As New Timer With {.Interval = 200}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If f.Modal Then
-                                           timer.Stop()
-                                           answer(f)
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        Try
-            show()
-        Finally
-            timer.Dispose()
-        End Try
-    End Sub
-
     Private Shared Function CountPages(doc As SOPrint) As Integer
         Dim preview As New Printing.PreviewPrintController
         doc.PrintController = preview
