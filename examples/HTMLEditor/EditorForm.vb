@@ -33,6 +33,6 @@ Public Class EditorForm
         MainMenuStrip = menu
 
         Editor.SessionStart()
-        If file IsNot Nothing Then Editor.Text = IO.File.ReadAllText(file)
+        If file IsNot Nothing Then Editor.HTMLController.Navigate(IO.Path.GetFullPath(file))
     End Sub
 End Class

@@ -72,14 +72,20 @@ namespace mshtml
             body = new HTMLBodyClass(this, b.Success ? b.Groups[1].Value : Regex.Replace(html, "<head.*?</head>|</?html[^>]*>|<!DOCTYPE[^>]*>", "", RegexOptions.IgnoreCase | RegexOptions.Singleline));
         }
 
-        /// <summary>A file path, a file URL or about:blank.</summary>
+        /// <summary>A file path, a file URL or about:blank; a file that cannot be read gives an error page.</summary>
         public static HTMLDocumentClass Load(string url)
         {
             if (string.IsNullOrEmpty(url) || url.StartsWith("about:", StringComparison.OrdinalIgnoreCase))
                 return new HTMLDocumentClass("");
-            if (url.StartsWith("file:", StringComparison.OrdinalIgnoreCase))
-                url = new Uri(url).LocalPath;
-            return new HTMLDocumentClass(File.ReadAllText(url));
+            string path = url.StartsWith("file:", StringComparison.OrdinalIgnoreCase) ? new Uri(url).LocalPath : url;
+            try
+            {
+                return new HTMLDocumentClass(File.ReadAllText(path));
+            }
+            catch (Exception e) when (e is IOException || e is UnauthorizedAccessException)
+            {
+                return new HTMLDocumentClass("<html><head><title>Cannot display the page</title></head><body><h1>This page cannot be displayed</h1><p>" + WebUtility.HtmlEncode(url) + "</p></body></html>");
+            }
         }
 
         public string title { get; set; }

@@ -36,7 +36,7 @@ Namespace Utility
             Dim sVol As String = Space(14)
             Dim dwReturn As String, lpSerialNumber As Integer
             Dim lLen As Integer, sFile As String
-            Dim dwSerial As Integer, dwMaxLen As Integer
+            Dim dwSerial As Short, dwMaxLen As Short
             Dim dwFlags As Integer, sFileSysName As String = Space(32)
             Dim iNulPos As Short, lpVolumeSerialNumber As Integer
             Dim lpMaximumComponentLength As Integer, lpFileSystemFlags As Integer
