@@ -29,7 +29,10 @@ Public Class FormsTests
         AddHandler doc.PrintPage, Sub(s, e) modes.Add(e.Mode)
         doc.DocumentName = "SOPrintTest"
         doc.Print()
-        AnswerDialog(Sub(f) f.Close(), Sub() doc.PrintPreview())
+        AnswerDialog(Sub(f)
+                         WaitFor(Function() modes.Contains(SOPrintArguments.PrintMode.PrintPreview))
+                         f.Close()
+                     End Sub, Sub() doc.PrintPreview())
         Assert.Equal(SOPrintArguments.PrintMode.Printing, modes.First())
         Assert.Equal(SOPrintArguments.PrintMode.PrintPreview, modes.Last())
     End Sub
