@@ -52,7 +52,7 @@ Public Class EncryptionClass
 
     Public Function CreateRndID(ByVal vLength As Integer, ByVal RndSeed As Integer) As String
 
-        If Len(RndSeed) Then
+        If RndSeed <> 0 Then
             Randomize(RndSeed)
         Else
             Randomize()

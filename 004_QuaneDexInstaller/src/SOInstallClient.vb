@@ -16,8 +16,8 @@ Public Class SOInstallClient
     '*************************
     Private WithEvents _Pack As SOInstallPackage
     ''' <summary>
-    ''' 1-based position of the package now being processed. Progress reports it as _CurrentPackage
-    ''' / package count * 100 * (value / 100); for example, package 2 of 4 at 50 gives 25.
+    ''' 1-based position of the package now being processed. Progress reports the packages done
+    ''' before it plus its own share; for example, package 2 of 4 at 50 gives 38.
     ''' </summary>
     Private _CurrentPackage As Int32
     Public Event BeforeRollout As BeforeRolloutEventHandler
@@ -131,9 +131,9 @@ Public Class SOInstallClient
         If Not Folder.EndsWith("\") Then Folder &= "\"
 
         RaiseEvent Status("Writing install instructions...")
-        ' The file is created or truncated before anything is known. If no package succeeded, it
-        ' is left empty, and RequiresUpdate will still report it as existing.
-        Dim s As System.IO.StreamWriter = New System.IO.StreamWriter(Folder & GetInstallerFileName())
+        ' The file is created or truncated only once there is something to write, so earlier
+        ' instructions stay when no package succeeded.
+        Dim s As System.IO.StreamWriter = Nothing
         Try
             Dim d As DataSet = New DataSet
             Dim ti As SOInstallItem = New SOInstallItem
@@ -166,6 +166,7 @@ Public Class SOInstallClient
                 t.Rows.Add(r)
                 d.Tables.Add(t)
 
+                s = New System.IO.StreamWriter(Folder & GetInstallerFileName())
                 s.Write(d.GetXml())
                 Write = True
             Else
@@ -173,8 +174,10 @@ Public Class SOInstallClient
             End If
         Catch : Write = False
         Finally
-            s.Flush()
-            s.Close()
+            If s IsNot Nothing Then
+                s.Flush()
+                s.Close()
+            End If
         End Try
         Try : RaiseEvent Status("...") : Catch : End Try
     End Function
@@ -324,7 +327,7 @@ Public Class SOInstallClient
                 'this allows you to track the progress. Only works if the consumer handles the update progress event
 
                 'call the rollout
-                p.RollOutUpdate()
+                If Not p.RollOutUpdate() Then Return False
             Next
             Try : RaiseEvent Complete() : Catch : End Try
             Try : RaiseEvent Status("Update complete!") : Catch : End Try
@@ -337,7 +340,7 @@ Public Class SOInstallClient
     '*************************
     Private Sub _Pack_Progress(ByVal value As Integer) Handles _Pack.Progress
         'added 11/13/2005
-        Try : RaiseEvent Progress(CInt(_CurrentPackage / _Items.Count * 100 * (value / 100))) : Catch : End Try
+        Try : RaiseEvent Progress(CInt((_CurrentPackage - 1 + value / 100) / _Items.Count * 100)) : Catch : End Try
     End Sub
 
 

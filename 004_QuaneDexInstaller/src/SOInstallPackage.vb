@@ -89,7 +89,7 @@ Public Class SOInstallPackage
                 itm.ByPassDownload = True
             Else
                 'SOInstaller cancel download
-                If c.UpdateCanceled Then
+                If c.UpdateCanceled Or UpdateCanceled Then
                     UpdateCanceled = True
                     Success = False
                     Return False
@@ -120,7 +120,9 @@ Public Class SOInstallPackage
                         End If
                     End If
                 Next
-                I.RollUpCheckPointFolder(itm.BinFolder)
+                For Each itm In _Items
+                    I.RollUpCheckPointFolder(itm.BinFolder)
+                Next
             End If
         End If
 
@@ -150,6 +152,9 @@ Public Class SOInstallPackage
             Try : RaiseEvent Progress(CInt((counter / _Items.Count) * 100)) : Catch : End Try
             If Not cancel Then
                 If Not I.RollOutUpdate(itm.BinFolder) And itm.Critical Then
+                    ' A failed roll-out leaves the Install folder; one that an earlier item of the
+                    ' same bin folder already rolled out is gone.
+                    If System.IO.Directory.Exists(I.GetInstallFolder(itm.BinFolder)) Then Return False
                 End If
             End If
         Next

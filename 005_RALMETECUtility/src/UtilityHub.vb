@@ -185,14 +185,14 @@ Public Class WebControlOperations
 #Region " Form Fields "
 
     ''' <summary>
-    ''' Every posted field is registered again as a hidden field of this page under the same name
-    ''' and value.
+    ''' Every posted field but the page's own state fields (named "__...") is registered again as a
+    ''' hidden field of this page under the same name, HTML-encoded, and value.
     ''' </summary>
     Public Sub CaptureFormFieldsAndRenderHidden(ByVal p As Page, ByVal hiddenFieldName As String, ByVal hiddenFieldInitialValue As String)
         Dim s As String
 
         For Each s In p.Request.Form.Keys
-            RenderHiddenFields(p, s, p.Request.Form(s))
+            If Not s Like "__*" Then RenderHiddenFields(p, HttpUtility.HtmlEncode(s), p.Request.Form(s))
         Next
 
     End Sub
@@ -360,16 +360,16 @@ Public Class WebControlOperations
 
     Public Function TableToHTMLDataList(ByVal oTable As DataTable, Optional ByVal RepeatColumns As Integer = 3, Optional ByVal SampleControl As DataList = Nothing) As String
         Dim oDataList As New DataList
-        oDataList.RepeatColumns = RepeatColumns
 
         If Not SampleControl Is Nothing Then
             oDataList = SampleControl
         Else
             oDataList.Visible = True
             ' Visibility and table layout are only forced on the default list; a sample control
-            ' keeps its own settings.
+            ' keeps its own settings but RepeatColumns.
             oDataList.RepeatLayout = RepeatLayout.Table
         End If
+        oDataList.RepeatColumns = RepeatColumns
 
         oDataList.DataSource = oTable
         oDataList.DataBind()

@@ -180,12 +180,12 @@ Public NotInheritable Class SOPasswordBin
         Cursor.Current = Cursors.WaitCursor
         AddIn.ReportStatus("Loading...")
         Try
-            ' A failed load is swallowed; nothing in this handler resets the status text or the
-            ' cursor.
             _App.LoadState(e.AddinData)
 
-        Catch
-
+        Catch ex As Exception
+            ' A failed load resets the cursor and replaces the "Loading..." status with the error.
+            Cursor.Current = Cursors.Default
+            AddIn.ReportStatus(ex.Message)
         End Try
 
     End Sub
@@ -415,8 +415,8 @@ Public NotInheritable Class SOPasswordBin
     End Sub
 
     ''' <summary>
-    ''' Every grid change below marks the document changed. That includes column resizing and simply
-    ''' moving the current cell.
+    ''' Every grid change below marks the document changed. That includes column resizing, but not
+    ''' moving the current cell without an edit.
     ''' </summary>
     Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
         _App.IsDirty = True
@@ -427,7 +427,7 @@ Public NotInheritable Class SOPasswordBin
     End Sub
 
     Private Sub DataGridView1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellChanged
-        _App.IsDirty = True
+        If DataGridView1.IsCurrentCellDirty Then _App.IsDirty = True
     End Sub
 
     Private Sub DataGridView1_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellDirtyStateChanged

@@ -315,8 +315,10 @@ Public Class SOPasswordBinApplication
         End Try
 
         Try
-            ' IsLoading is still True here, so IsBusy reads True and no sort request is raised
-            ' from this call.
+            ' The saved sort settings come back first. IsLoading is still True here, so IsBusy
+            ' reads True and no sort request is raised from these setters or this call.
+            SortBy = CType(Data.Rows(0)("SortBy"), EnumSortBy)
+            SortDirection = CType(Data.Rows(0)("SortDirection"), Windows.Forms.SortOrder)
             Sort()
         Catch
 

@@ -55,6 +55,7 @@ Public Class SOPasswordBinCredentials
     Public Sub FromString(ByVal s As String)
         Dim e As New EncryptionLib.EncryptionClass
         Dim sr As New System.IO.StringReader(e.UnEncrypt(s, lkp))
+        Clear()
         _pbc.ReadXml(sr)
     End Sub
 

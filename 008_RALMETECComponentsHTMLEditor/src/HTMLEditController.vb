@@ -29,8 +29,8 @@ Public Class HTMLEditController
 #Region "Public Properties"
 
     ''' <summary>
-    ''' Built from whatever document is attached at first access. Unlike the context and formatter,
-    ''' it is never replaced when the document changes.
+    ''' Built from whatever document is attached at first access, and like the context and
+    ''' formatter rebuilt when a document is connected.
     ''' </summary>
     Public ReadOnly Property SpellCheck() As HTMLSpellCheck
         Get
@@ -150,6 +150,7 @@ Public Class HTMLEditController
 
             _Context = New HTMLContext(_Doc)
             _Format = New HTMLFormatter(_Doc)
+            _SpellCheck = New HTMLSpellCheck(_Doc)
             Return True
         Catch
             Return False
@@ -159,6 +160,7 @@ Public Class HTMLEditController
     Public Function DisConnectDocumentObjects() As Boolean
         Try
             _Format = Nothing
+            _SpellCheck = Nothing
             _Context = Nothing
             _Body = Nothing
             _Doc = Nothing
@@ -212,6 +214,8 @@ Public Class HTMLEditController
                     _PendingText = Value
                 End If
             Catch
+                ' A write that fails keeps the text pending for the next document.
+                _PendingText = Value
             End Try
         End Set
     End Property

@@ -235,7 +235,7 @@ Public Class HTMLEditorControl
                 sw.Close()
                 _Result = fd.FileName
             Catch
-
+                If sw IsNot Nothing Then sw.Dispose()
             End Try
         End If
         Return _Result

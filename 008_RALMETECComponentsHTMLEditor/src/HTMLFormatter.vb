@@ -49,9 +49,9 @@ Public Class HTMLSpellCheck
         Try
             Dim ErrorsOccured As Boolean
 
-            ' SearchText is used as a regular-expression pattern here, and the number of
-            ' matches sets how many times findText runs below.
-            Dim Matches As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(doc.text, SearchText)
+            ' SearchText is matched as plain text here, and the number of matches sets how many
+            ' times findText runs below.
+            Dim Matches As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(doc.text, System.Text.RegularExpressions.Regex.Escape(SearchText))
             Dim MatchFound As System.Text.RegularExpressions.Match
             For Each MatchFound In Matches
                 ' A count of 1 searches forward; flag 2 asks for whole-word matches.
@@ -157,9 +157,10 @@ Public Class HTMLFormatter
     Inherits HTMLBaseOperator
     Public Function FormatTextasHTML(ByVal s As String) As String
         Try
-            ' Only CR LF pairs become breaks, so a lone CR or LF is kept. A tab becomes eleven
-            ' non-breaking spaces. A Nothing input throws and is returned unchanged.
-            Return s.Replace(Chr(13) & Chr(10), "<BR>").Replace(vbTab, "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;")
+            ' The text is HTML-encoded first. Only CR LF pairs become breaks, so a lone CR or LF is
+            ' kept. A tab becomes eleven non-breaking spaces. A Nothing input throws and is
+            ' returned unchanged.
+            Return System.Net.WebUtility.HtmlEncode(s).Replace(Chr(13) & Chr(10), "<BR>").Replace(vbTab, "&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;")
         Catch
             Return s
         End Try
@@ -184,8 +185,9 @@ Public Class HTMLFormatter
     Public Function GetFont() As mshtml.IHTMLFontElement
         Try
             Dim e As mshtml.IHTMLElement = CType(GetElementAtPoint(), mshtml.IHTMLElement)
-            ' Only ancestors are tested, starting from the parent. Any failure, including a
+            ' The element itself is tested first, then its ancestors. Any failure, including a
             ' missing current event in GetElementAtPoint, returns Nothing.
+            If TypeOf e Is mshtml.IHTMLFontElement Then Return CType(e, mshtml.IHTMLFontElement)
             Do Until e.parentElement Is Nothing
                 e = e.parentElement
                 If e Is Nothing Then Exit Function
@@ -208,7 +210,8 @@ Public Class HTMLFormatter
     Public Function SetFont(ByVal f As Font) As Boolean
 
         Me.FontName(f)
-        Me.FontSize(CInt(f.Size))
+        ' The point size goes to the nearest HTML size: 8, 10, 12, 14, 18, 24 and 36 points are 1 to 7.
+        Me.FontSize(1 + Array.FindAll(New Single() {9, 11, 13, 16, 21, 30}, Function(p) f.Size >= p).Length)
         ' Italic and Bold toggle the current state, so they are only sent when the font asks
         ' for them.
         If f.Italic Then Me.Italic()
@@ -223,8 +226,7 @@ Public Class HTMLFormatter
         Return MyBase.Execute("FontName", False, Name)
     End Function
     Public Function FontSize(ByVal x As Integer) As Boolean
-        ' HTML font sizes run from 1 to 7, so 12 becomes 7 and 0 becomes 1. A point size
-        ' passed from SetFont(Font), such as 10, lands on 7.
+        ' HTML font sizes run from 1 to 7, so 12 becomes 7 and 0 becomes 1.
         If x > 7 Then x = 7
         If x < 1 Then x = 1
         Return MyBase.Execute("FontSize", False, x)
@@ -345,6 +347,7 @@ Public Class HTMLContext
     Private Function ClipBoardSupported() As Boolean
         Dim iData As System.Windows.Forms.IDataObject
         iData = System.Windows.Forms.Clipboard.GetDataObject
+        If iData Is Nothing Then Return False
 
         ' Paste availability comes from the clipboard contents (HTML or text), not from the
         ' editor's command state.
@@ -370,7 +373,8 @@ Public Class HTMLBaseOperator
     Public Function InsertHTML(ByVal e As String) As Boolean
         If Document Is Nothing = False Then
             If Document.selection Is Nothing = False Then
-                Dim r As mshtml.IHTMLTxtRange = CType(Document.selection.createRange(), mshtml.IHTMLTxtRange)
+                ' A control selection (an image, say) is no text range and gives False.
+                Dim r As mshtml.IHTMLTxtRange = TryCast(Document.selection.createRange(), mshtml.IHTMLTxtRange)
                 If r Is Nothing = False Then
                     r.pasteHTML(e)
                     Return True
@@ -397,24 +401,27 @@ Public Class HTMLBaseOperator
 
         Select Case e
             Case EnumAdvancedMenuCommands.Horizonatal_Rule
-                Execute("InsertHorizontalRule")
+                Return Execute("InsertHorizontalRule")
             Case EnumAdvancedMenuCommands.Time_Date
                 If Document Is Nothing = False Then
                     Dim f As New FormDateTime
                     If f.ShowDialog() = DialogResult.OK Then
                         If Document.selection Is Nothing = False Then
-                            Dim r As mshtml.IHTMLTxtRange = CType(Document.selection.createRange(), mshtml.IHTMLTxtRange)
+                            Dim r As mshtml.IHTMLTxtRange = TryCast(Document.selection.createRange(), mshtml.IHTMLTxtRange)
                             If r Is Nothing = False Then
                                 ' The chosen text is pasted as HTML at the selection but
                                 ' appended as plain text when there is no selection.
                                 r.pasteHTML(f.SelectedText)
+                                Execute = True
                             End If
                         Else
                             Document.body.insertAdjacentText("beforeEnd", f.SelectedText)
+                            Execute = True
                         End If
                     End If
                     If f Is Nothing = False Then
                         f.Close()
+                        f.Dispose()
                         f = Nothing
                     End If
                 End If
@@ -432,9 +439,9 @@ Public Class HTMLBaseOperator
 
                         ' An empty body skips counting and reports zeros.
                         If r.text <> Nothing Then
-                            ' Counts space-separated pieces, so "a  b" with two spaces counts
-                            ' 3, and a line break does not separate words.
-                            WORDCOUNT = r.text.Split(" "c).Length
+                            ' Spaces, tabs and line breaks separate words, and runs of them
+                            ' count no empty words.
+                            WORDCOUNT = r.text.Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Length
                             Dim f As String = r.text
                             sTextNoSpace = f.Replace(" ", "").Length
                             sTextWithSpace = f.Length
@@ -449,6 +456,7 @@ Public Class HTMLBaseOperator
                         s1 = "Characters (with spaces) INSERT" & CStr(sTextWithSpace)
                         s = s & s1.Replace("INSERT", StrDup(60 - s1.Length, ".")) & vbCrLf
                         MessageBox.Show(s, "Word Count")
+                        Execute = True
                     End If
 
                 End If

@@ -74,7 +74,7 @@ Public Class EditorTests
         Editor.Format.FontSize(0)
         Editor.Format.ForeColor(Drawing.Color.Orange)
         Editor.Format.Backcolor(Drawing.Color.Black)
-        Dim font As New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 3, Drawing.FontStyle.Bold)
+        Dim font As New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 12, Drawing.FontStyle.Bold)
         Editor.Format.SetFont(font)
         Editor.Format.Bulletted()
         Editor.Format.Numbered()
@@ -87,6 +87,7 @@ Public Class EditorTests
         Assert.Equal({"fontsize=7", "fontsize=1", "forecolor=RGB(255,165,0)", "backcolor=RGB(0,0,0)", "fontname=" & font.Name, "fontsize=3", "bold=",
                       "insertunorderedlist=", "insertorderedlist=", "justifycenter=", "indent=", "outdent=", "2d-position=True", "multipleselection=True"}, commands)
         Assert.Equal("a<BR>b&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;c", Editor.Format.FormatTextasHTML("a" & vbCrLf & "b" & vbTab & "c"))
+        Assert.Equal("a &lt; b &amp; c", Editor.Format.FormatTextasHTML("a < b & c"))
         Assert.Null(Editor.Format.GetFont())
         Editor.Format.ExcuteCommand(HTMLBaseOperator.EnumAdvancedMenuCommands.Horizonatal_Rule)
         Assert.Equal("<B><I><U><B><HR></B></U></I></B>", Editor.Text)
@@ -109,7 +110,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub WordCountAndDateTimeCommands()
-        Start("The quick brown fox jumps")
+        Start("The quick" & vbCrLf & "brown fox jumps")
         Dim message As String = Nothing
         AnswerDialog(Sub(f)
                          message = f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f))).First(Function(v) v IsNot Nothing AndAlso v.StartsWith("Words"))
@@ -117,8 +118,8 @@ Public Class EditorTests
                      End Sub, Sub() Editor.Format.ExcuteCommand(HTMLBaseOperator.EnumAdvancedMenuCommands.Word_Count))
         Dim lines = message.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal("Words " & New String("."c, 50) & "5", lines(0))
-        Assert.EndsWith(".21", lines(1))
-        Assert.EndsWith(".25", lines(2))
+        Assert.EndsWith(".23", lines(1))
+        Assert.EndsWith(".26", lines(2))
 
         Dim chosen As String = Nothing
         AnswerDialog(Sub(f)
@@ -129,7 +130,7 @@ Public Class EditorTests
                          CType(f.Controls.Find("btnOK", True).Single(), Button).PerformClick()
                      End Sub, Sub() Editor.Format.ExcuteCommand(HTMLBaseOperator.EnumAdvancedMenuCommands.Time_Date))
         Assert.Equal(Now.ToString("D"), chosen)
-        Assert.Equal("The quick brown fox jumps" & chosen, Editor.Text)
+        Assert.Equal("The quick" & vbCrLf & "brown fox jumps" & chosen, Editor.Text)
     End Sub
 
     <Fact>
@@ -157,10 +158,13 @@ Public Class EditorTests
         Assert.True(Editor.Context.CanPaste())
         Clipboard.SetImage(New Drawing.Bitmap(2, 2))
         Assert.False(Editor.Context.CanPaste())
+        Clipboard.Clear()
+        Assert.False(Editor.Context.CanPaste())
     End Sub
 
     <Fact>
     Public Sub SpellCheckWalksEachWordOnceAndChangesOne()
+        Assert.Empty(Editor.SpellCheck.BuildUniqueWordList())
         Start("I cnat spell, I cnat write")
         Dim spell = Editor.SpellCheck
         Dim events As New List(Of String)
@@ -176,6 +180,9 @@ Public Class EditorTests
         Assert.Equal("cnat", CType(Document.selection.createRange(), mshtml.IHTMLTxtRange).text)
         spell.ChangeWord("can't")
         Assert.Equal("I can't spell, I can't write", Editor.HTMLToText)
+        spell.ChangeWord("spell,", "spell(")
+        spell.ChangeWord("spell(", "spell")
+        Assert.Equal("I can't spell I can't write", Editor.HTMLToText)
         Assert.Equal("spell,", spell.GetNextWord())
         Assert.Equal("write", spell.GetNextWord())
         Assert.Null(spell.GetNextWord())

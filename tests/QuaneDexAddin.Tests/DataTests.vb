@@ -17,7 +17,9 @@ Public Class DataTests
     <Fact>
     Public Sub SerializeKeepsColumnTypesThroughTheSystemTable()
         Dim h As New SODataHelper
-        Dim xml = h.Serialize(People())
+        Dim ds = People()
+        h.Serialize(ds)
+        Dim xml = h.Serialize(ds)
         Assert.Contains("SOSYS_People", xml)
         Dim back = h.DeSerialize(xml)
         Assert.Equal(1, back.Tables.Count)
@@ -98,12 +100,16 @@ Public Class DataTests
         Assert.Equal(0, h.Find("Tea for two", New SOSearchCriteria("tea")With {.FindWholeWordOnly = True}).Count)
         Assert.Equal(1, h.Find("Tea for two", New SOSearchCriteria("tea FOR two") With {.FindWholeWordOnly = True}).Count)
         Assert.Equal(0, h.Find(CStr(Nothing), "tea").Count)
+        Assert.Equal("+b", h.Find("a+b (c)", "+b (c").Item(0).Value)
+        Assert.Equal(0, h.Find("Tea", "coffee  milk").Count)
 
         Dim t = People().Tables(0)
+        t.Columns.Add("Pet Name")
         Assert.Equal({"Bob"}, h.Find(t, "chess").Select(Function(r) CStr(r("Name"))).ToArray())
         Assert.Equal(2, h.Find(t, "chess O'Neil").Length)
         Assert.Empty(h.Find(t, New SOSearchCriteria("chess tea") With {.FindWholeWordOnly = True}))
         Assert.Null(h.Find(t, ""))
+        Assert.Empty(h.Find(t, "te*a"))
     End Sub
 
     <Fact>

@@ -73,6 +73,8 @@ Public Class FormsTests
         Assert.False(table.Columns.Contains("txtHidden"))
         Assert.Equal(" --- Options --- " & vbCrLf & vbCrLf & "txtTitle : Groceries" & vbCrLf & "chkDone : True" & vbCrLf, auto.ControlsToText(workspace, "Options"))
         Assert.Contains("chkDone : </FONT></B></TD>  <TD VALIGN='top'><FONT SIZE='2' FACE='Arial'>True</FONT>", auto.ControlsToHTML(workspace, Nothing))
+        title.Text = "<b>Tea</b>"
+        Assert.Contains("&lt;b&gt;Tea&lt;/b&gt;", auto.ControlsToHTML(workspace, Nothing))
 
         table.Rows(0)("txtTitle") = "Hardware"
         table.Rows(0)("chkDone") = "False"

@@ -148,6 +148,10 @@ Public Class HostTests
         Dim list As New SOFileIOInfoCollection
         c.GetExportList(list)
         Assert.Equal(2, list.Count)
+        Dim bag As New QuaneDex.Addin.Collections.BaseCollection
+        bag.Add("first")
+        bag.Add("second")
+        Assert.Equal(2, bag.Count)
         Assert.Equal(".txt", list("TXT").Extension)
         Assert.Equal("Text", list("TXT").Title)
         Assert.Equal("htm", list("HTM").GetExtensionNoDot())

@@ -83,6 +83,9 @@ Public Class PasswordBinTests
         Dim cipher = CStr(saved.AddinData.Tables("PasswordBinCredentials").Rows(0)(0))
         Assert.Matches("^[0-9A-F]+$", cipher)
         Assert.DoesNotContain("s3cret", cipher)
+        Dim read As New SOPasswordBinCredentials
+        read.FromString(cipher)
+        Assert.Equal(3, read.Data.Tables(0).Rows.Count)
         Assert.Equal("Bank", saved.AddinData.Tables("Subject").Rows(0)("Subject"))
         Assert.Equal(3, saved.AddinData.Tables("Subject").Rows(0)("SortBy"))
         Assert.Equal("Secret", saved.AddinData.ExtendedProperties("SelectedExportTable"))
@@ -123,6 +126,7 @@ Public Class PasswordBinTests
     Public Sub ASaveWithoutThePanelIsCancelled()
         Dim host As New Host(start:=False)
         host.Load(New DataSet)
+        Assert.NotEqual("Loading...", host.Status.Last())
         Assert.True(host.Save().Cancel)
     End Sub
 

@@ -47,6 +47,10 @@ Public Class InstallerTests
         Assert.Equal("Update complete!", status.Last())
 
         Assert.False(client.RequiresUpdate(Bin))
+        Dim none As New SOInstallClient
+        none.Add(New SOInstallPackage("Empty") With {.Success = False})
+        Assert.False(none.Write(Bin))
+        Assert.False(none.RequiresUpdate(Bin))
         Assert.True(client.Write(Bin))
         Assert.True(client.RequiresUpdate(Bin))
         Dim rollout As New SOInstallClient
@@ -68,6 +72,9 @@ Public Class InstallerTests
         Assert.True(client.Update())
         Assert.Equal({"a.txt", "b.txt"}, Names(Install))
         Assert.False(Directory.Exists(Path.Combine(Install, "CheckPoint")))
+        Dim empty As New SOInstallClient With {.UseDownloadCheckPoint = True}
+        empty.Add(New SOInstallPackage("Empty"))
+        Assert.True(empty.Update())
     End Sub
 
     <Fact>
@@ -126,6 +133,11 @@ Public Class InstallerTests
         File.WriteAllText(Path.Combine(Install, "z.txt"), "z")
         Diagnostics.Process.Start("ln", "-s /proc/sys " & Path.Combine(Bin, "z.txt")).WaitForExit()
         Assert.False(installer.RollOutUpdate(Bin))
+        Dim client As New SOInstallClient
+        Dim critical = Package("Main", "z.txt")
+        CType(critical.Items(1), SOInstallItem).Critical = True
+        client.Add(critical)
+        Assert.False(client.RollOutUpdate())
         Diagnostics.Process.Start("rm", Path.Combine(Bin, "z.txt")).WaitForExit()
         Assert.Equal("a v1", File.ReadAllText(Path.Combine(Bin, "a.txt")))
         Assert.Equal("c kept", File.ReadAllText(Path.Combine(Bin, "c.txt")))

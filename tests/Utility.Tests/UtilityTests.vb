@@ -131,7 +131,8 @@ Public Class UtilityTests
             server.StandardOutput.ReadLine()
             Using client As New Net.WebClient
                 client.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
-                Dim page = client.UploadString("http://127.0.0.1:" & port & "/Default.aspx", "Note=hi+there&Color=red")
+                Dim page = client.UploadString("http://127.0.0.1:" & port & "/Default.aspx", "Note=hi+there&Color=red&%3Cb%3E=x")
+                Assert.Contains("name=""&lt;b&gt;""", page)
                 Assert.Contains("<input type=""hidden"" name=""Note"" id=""Note"" value=""hi there"" />", page)
                 Assert.Contains("<input type=""hidden"" name=""Color"" id=""Color"" value=""red"" />", page)
                 Assert.Contains("<td Title=""Five pears"">5</td>", page)

@@ -102,8 +102,7 @@ Namespace Arguments
             dth.WriteColumnValue(_dt, "Domain", Domain)
             dth.WriteColumnValue(_dt, "FilePath", FilePath)
 
-            ' A missing icon is written as an empty string. FromXML skips an empty value and
-            ' leaves its own icon untouched.
+            ' A missing icon is written as an empty string, which FromXML reads back as no icon.
             Dim _iconstring As String = ""
             Dim _ms As New MemoryStream()
 
@@ -159,12 +158,14 @@ Namespace Arguments
             Try
                 _iconstring = dth.ReadColumnValue(_dt, "Icon16")
                 ' VB treats Nothing and an empty string as equal here, so both a missing and an
-                ' empty column skip the decode.
+                ' empty column skip the decode and leave no icon.
                 If Not _iconstring = Nothing Then
                     _ms = New MemoryStream(Convert.FromBase64String(_iconstring))
                     Me.Icon16 = New System.Drawing.Icon(_ms)
                     _ms.Close()
                     _ms = Nothing
+                Else
+                    Me.Icon16 = Nothing
                 End If
             Catch
 
@@ -179,6 +180,8 @@ Namespace Arguments
                     Me.Icon32 = New System.Drawing.Icon(_ms)
                     _ms.Close()
                     _ms = Nothing
+                Else
+                    Me.Icon32 = Nothing
                 End If
             Catch
 
@@ -191,7 +194,7 @@ Namespace Arguments
         'this function is used so serialization and deserialization does not need to take place upon first run of an addin.
         Public Sub CopyFrom(ByVal Parameter As QuaneDex.Addin.Arguments.SOOutputArgument)
             ' Goes through the full XML round trip, so the rules above apply. For example, a
-            ' Nothing icon in Parameter leaves this object's icon as it was.
+            ' Nothing icon in Parameter leaves this object with no icon.
             Me.FromXML(Parameter.ToXML)
         End Sub
 

@@ -293,7 +293,7 @@ Namespace Automation
                 If Not c Is Nothing AndAlso (c.Visible And ControlExist(c.Name)) Then
                     Try
                         s = s & ("<TR><TD NOWRAP VALIGN='top'><B><FONT SIZE='2' FACE='Arial'>" & c.Name & " : </FONT></B></TD>")
-                        s = s & ("  <TD VALIGN='top'><FONT SIZE='2' FACE='Arial'>" & CStr(cf.GetControlValue(c)) & "</FONT></TD>")
+                        s = s & ("  <TD VALIGN='top'><FONT SIZE='2' FACE='Arial'>" & System.Web.HttpUtility.HtmlEncode(CStr(cf.GetControlValue(c))) & "</FONT></TD>")
                     Catch
                     End Try
                 End If

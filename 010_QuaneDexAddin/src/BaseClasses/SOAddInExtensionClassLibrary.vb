@@ -176,8 +176,8 @@ Namespace BaseClasses
         End Sub
 
         ''' <summary>
-        ''' Overridable so a derived add-in can render its own page. Any failure is swallowed, and
-        ''' the caller gets no sign that the page was not written.
+        ''' Overridable so a derived add-in can render its own page. A failure to render or to write
+        ''' the page reaches the caller.
         ''' </summary>
         Public Overridable Sub Addin_RenderHTML(ByVal e As SOIOHTMLRender)
             Try
@@ -219,18 +219,18 @@ Namespace BaseClasses
                 tw.RenderEndTag()
                 tw.RenderEndTag()
 
-                ' A failed file write is ignored here, separately from rendering errors.
+                ' A failed file write is reported here, separately from rendering errors.
                 Try
 
                     Dim myio As New SOSimpleIO
-                    myio.WriteFile(e.HTMLPagePath, tw.InnerWriter.ToString)
+                    If Not myio.WriteFile(e.HTMLPagePath, tw.InnerWriter.ToString) Then Throw New System.IO.IOException("The HTML page could not be written: " & e.HTMLPagePath)
 
                 Catch
-
+                    Throw
                 End Try
 
             Catch
-
+                Throw
             End Try
 
         End Sub

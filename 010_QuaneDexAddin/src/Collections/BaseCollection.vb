@@ -53,11 +53,11 @@ Public Class BaseCollection
     End Sub
 
     ''' <summary>
-    ''' Every call uses the same key, so BaseSet replaces the entry an earlier call stored instead
-    ''' of adding another.
+    ''' Every call adds another entry under the same empty key; the string indexer finds only the
+    ''' first of them.
     ''' </summary>
     Public Overridable Sub Add(ByVal oObject As Object)
-        MyBase.BaseSet("", oObject)
+        MyBase.BaseAdd("", oObject)
     End Sub
 
     Public Sub Remove(ByVal Key As String)

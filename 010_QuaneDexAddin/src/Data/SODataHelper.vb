@@ -57,6 +57,8 @@ Namespace Data
                 Dim tSys As DataTable 'system table to hold datatype definitions
                 tSys = CreateNewSystemTable(t)
                 tSys = ConvertDTypeToColumn(t, tSys)
+                ' A system table from an earlier call is replaced, not added again.
+                If d.Tables.Contains(tSys.TableName) Then d.Tables.Remove(tSys.TableName)
                 d.Tables.Add(tSys)
             End If
 
@@ -138,12 +140,13 @@ Namespace Data
         ''' <summary>
         ''' The double conversion normalises the column to the type it would be restored as. Memo
         ''' and unknown types fall to String, so those columns are searched too. Quotes are doubled
-        ''' for the filter literal, for example O'Neil gives "( Name LIKE '%O''Neil%' )".
+        ''' for the filter literal, and the wildcards * and % and brackets are bracketed, for example
+        ''' O'Neil gives "( [Name] LIKE '%O''Neil%' )".
         ''' </summary>
         Private Function BuildFindExpression(ByRef c As DataColumn, ByVal e As SOSearchCriteria) As String
             Dim dt As String = ConvertDataType(ConvertDataType(c)).ToString
             If dt = "System.String" Then
-                Return "( " & c.ColumnName & " LIKE '%" & Replace(e.FindExpression, "'", "''") & "%' )"
+                Return "( [" & c.ColumnName & "] LIKE '%" & Regex.Replace(Replace(e.FindExpression, "'", "''"), "[\[\]*%]", "[$0]") & "%' )"
             Else
                 ' Returning Nothing tells the callers to leave this column out of the filter.
                 Return Nothing
@@ -170,7 +173,7 @@ Namespace Data
                 Return New Regex("n").Match("q").Captures
             End If
 
-            Dim m As Match
+            Dim m As Match = Match.Empty
             Dim r As Regex
 
             If e.FindWholeWordOnly = True Then
@@ -186,12 +189,13 @@ Namespace Data
                 'See if the string in FindIn matches any one of the words 
                 'of the expression
 
-                For Each s As String In e.FindExpression.Split(" "c)
+                ' Each word is matched as plain text, and doubled spaces give no empty word.
+                For Each s As String In e.FindExpression.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
 
                     If e.MatchCase Then
-                        r = New Regex(s)
+                        r = New Regex(Regex.Escape(s))
                     Else
-                        r = New Regex(s, RegexOptions.IgnoreCase)
+                        r = New Regex(Regex.Escape(s), RegexOptions.IgnoreCase)
                     End If
 
                     m = r.Match(FindIn)
@@ -227,7 +231,7 @@ Namespace Data
                             End If
                         End If
                     Else
-                        For Each s As String In e.FindExpression.Split(" "c)
+                        For Each s As String In e.FindExpression.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                             sf = BuildFindExpression(dc, s)
                             If sf Is Nothing = False Then
                                 If sfil Is Nothing Then
@@ -240,7 +244,8 @@ Namespace Data
                     End If
                 Next
 
-                'Select all qualifying rows of the table
+                'Select all qualifying rows of the table; with no text column nothing qualifies
+                If sfil Is Nothing Then Return New DataRow() {}
                 Try
                     Return t.Select(sfil)
                 Catch

@@ -112,6 +112,7 @@ Namespace IO
                 PreviewDlg.StartPosition = FormStartPosition.CenterScreen
                 PreviewDlg.WindowState = FormWindowState.Maximized ' this shows the preview maximized
                 PreviewDlg.ShowDialog()
+                PreviewDlg.Dispose()
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try

@@ -18,9 +18,9 @@ Namespace IO
 
         Public Function ReadFile(ByVal Path As String) As String
             Try
-                Dim r As New System.IO.StreamReader(Path)
-                ReadFile = r.ReadToEnd
-                r.Close()
+                Using r As New System.IO.StreamReader(Path)
+                    ReadFile = r.ReadToEnd
+                End Using
             Catch
             End Try
         End Function
@@ -28,10 +28,10 @@ Namespace IO
         Public Function WriteFile(ByVal Path As String, ByVal t As String, ByVal e As System.Text.Encoding) As Boolean
             Try
                 ' False overwrites any existing file instead of appending.
-                Dim w As New System.IO.StreamWriter(Path, False, e)
-                w.Write(t)
-                w.Flush()
-                w.Close()
+                Using w As New System.IO.StreamWriter(Path, False, e)
+                    w.Write(t)
+                    w.Flush()
+                End Using
                 Return True
             Catch
                 Return False

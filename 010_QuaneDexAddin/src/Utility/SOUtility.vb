@@ -33,7 +33,7 @@ Namespace Utility
         ''' "1234-ABCD". Returns Nothing when the call fails.
         ''' </summary>
         Public Function GetDiskSerialNo(ByVal PathName As String) As String
-            Dim sVol As String = Space(14)
+            Dim sVol As String = Space(MAX_PATH)
             Dim dwReturn As String, lpSerialNumber As Integer
             Dim lLen As Integer, sFile As String
             Dim dwSerial As Short, dwMaxLen As Short
@@ -63,8 +63,8 @@ Namespace Utility
             dwSerial = HiWord(lpSerialNumber)
             dwMaxLen = LoWord(lpSerialNumber)
 
-            sFile = VB6.Format(Hex(dwSerial), "0000")
-            Dim FileName As String = VB6.Format(Hex(dwMaxLen), "0000")
+            sFile = Hex(dwSerial).PadLeft(4, "0"c)
+            Dim FileName As String = Hex(dwMaxLen).PadLeft(4, "0"c)
 
             dwReturn = sFile & "-" & FileName
             Return dwReturn
@@ -76,7 +76,7 @@ Namespace Utility
         ''' Returns the volume label, "(no label)" when it is blank, or Nothing when the call fails.
         ''' </summary>
         Public Function GetDiskVolumeName(ByVal PathName As String) As String
-            Dim sVol As String = Space(14)
+            Dim sVol As String = Space(MAX_PATH)
             Dim dwReturn As String, lpSerialNumber As Integer
             Dim iNulPos As Short
 
