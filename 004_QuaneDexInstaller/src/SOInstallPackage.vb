@@ -154,7 +154,7 @@ Public Class SOInstallPackage
                 If Not I.RollOutUpdate(itm.BinFolder) And itm.Critical Then
                     ' A failed roll-out leaves the Install folder; one that an earlier item of the
                     ' same bin folder already rolled out is gone.
-                    If System.IO.Directory.Exists(I.GetInstallFolder(itm.BinFolder)) Then Return False
+                    If New RALMETEC.Utility.FileOperations().FolderExist(I.GetInstallFolder(itm.BinFolder)) Then Return False
                 End If
             End If
         Next
