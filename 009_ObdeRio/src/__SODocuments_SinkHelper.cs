@@ -24,13 +24,13 @@ namespace ObdeRio
         /// Each callback checks for null first, so an event raised before any handler is attached
         /// is silently dropped.
         /// </summary>
-        public void OnDocumentActivated(ref mshtml.DispHTMLDocument a)
+        public void OnDocumentActivated(ref mshtml.DispHTMLDocument d)
         {
             if (m_OnDocumentActivatedDelegate != null)
             {
                 // The document is passed by ref, so a handler that reassigns it changes what the
                 // COM caller gets back.
-                m_OnDocumentActivatedDelegate(ref a);
+                m_OnDocumentActivatedDelegate(ref d);
             }
         }
 

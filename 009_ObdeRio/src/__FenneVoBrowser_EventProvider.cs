@@ -1,7 +1,7 @@
 namespace ObdeRio
 {
 
-    #region _FenneVoBrowser_SinkHelper Class
+    #region __FenneVoBrowser_SinkHelper Class
 
     /// <summary>
     /// Hidden from type-library browsers. With no class interface generated, COM sees this object
@@ -137,7 +137,7 @@ namespace ObdeRio
 
     #endregion
 
-    #region _FenneVoBrowser_EventProvider Class
+    #region __FenneVoBrowser_EventProvider Class
 
     internal sealed partial class __FenneVoBrowser_EventProvider : ObdeRio.__FenneVoBrowser_Event, System.IDisposable
     {
@@ -169,7 +169,7 @@ namespace ObdeRio
                 0x93, 0x2F, 0x18, 0x3C, 0x47, 0x13, 0x6E, 0x41, 0xB9, 0x9D, 0x9D, 0x4D, 0xC, 0xA0, 0xB3, 0x3E
             });
             m_ConnectionPointContainer.FindConnectionPoint(ref guid, out pCP);
-            m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            m_ConnectionPoint = pCP;
             // A fresh list on every Init, so it never holds sinks of a connection point that was
             // already released.
             m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -219,9 +219,7 @@ namespace ObdeRio
                         // Delegate Equals matches on target and method, so only an equal delegate
                         // unsubscribes. A handler added twice has two sinks, and one remove call
                         // drops only the first match in list order.
-                        if (((sinkHelper.m_OnNavigateDelegate != null)
-                                    && ((sinkHelper.m_OnNavigateDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnNavigateDelegate != null && sinkHelper.m_OnNavigateDelegate.Equals(handler))
                         {
                             // Removing inside the loop is fine only because every path breaks
                             // right after, so the stale count never drives another pass.
@@ -290,9 +288,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnStopDelegate != null)
-                                    && ((sinkHelper.m_OnStopDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnStopDelegate != null && sinkHelper.m_OnStopDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -341,9 +337,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnCloseDelegate != null)
-                                    && ((sinkHelper.m_OnCloseDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnCloseDelegate != null && sinkHelper.m_OnCloseDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -392,9 +386,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnRefreshDelegate != null)
-                                    && ((sinkHelper.m_OnRefreshDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnRefreshDelegate != null && sinkHelper.m_OnRefreshDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -443,9 +435,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnBackDelegate != null)
-                                    && ((sinkHelper.m_OnBackDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnBackDelegate != null && sinkHelper.m_OnBackDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -494,9 +484,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnForwardDelegate != null)
-                                    && ((sinkHelper.m_OnForwardDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnForwardDelegate != null && sinkHelper.m_OnForwardDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -545,9 +533,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnHomeDelegate != null)
-                                    && ((sinkHelper.m_OnHomeDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnHomeDelegate != null && sinkHelper.m_OnHomeDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -596,9 +582,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnCloseDocumentDelegate != null)
-                                    && ((sinkHelper.m_OnCloseDocumentDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnCloseDocumentDelegate != null && sinkHelper.m_OnCloseDocumentDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -647,9 +631,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnWriteInDelegate != null)
-                                    && ((sinkHelper.m_OnWriteInDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnWriteInDelegate != null && sinkHelper.m_OnWriteInDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -702,9 +684,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnIsBusyRequestDelegate != null)
-                                    && ((sinkHelper.m_OnIsBusyRequestDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnIsBusyRequestDelegate != null && sinkHelper.m_OnIsBusyRequestDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -753,9 +733,7 @@ namespace ObdeRio
                     while ((index < count))
                     {
                         ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
-                        if (((sinkHelper.m_OnExecuteDelegate != null)
-                                    && ((sinkHelper.m_OnExecuteDelegate.Equals(handler) == true)
-                                    && true)))
+                        if (sinkHelper.m_OnExecuteDelegate != null && sinkHelper.m_OnExecuteDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);

@@ -134,11 +134,11 @@ namespace ObdeRio
 		/// caller, because strings are immutable and the parameter is not ref. With no handler the
 		/// text is dropped.
 		/// </summary>
-		public void OnWebBrowserStatusTextChange([In] string a)
+		public void OnWebBrowserStatusTextChange([In] string Text)
 		{
 			if (this.m_OnWebBrowserStatusTextChangeDelegate != null)
 			{
-				this.m_OnWebBrowserStatusTextChangeDelegate(a);
+				this.m_OnWebBrowserStatusTextChangeDelegate(Text);
 			}
 		}
 
@@ -158,19 +158,19 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnWebBrowserNavigateComplete([In] string a)
+		public void OnWebBrowserNavigateComplete([In] string URL)
 		{
 			if (this.m_OnWebBrowserNavigateCompleteDelegate != null)
 			{
-				this.m_OnWebBrowserNavigateCompleteDelegate(a);
+				this.m_OnWebBrowserNavigateCompleteDelegate(URL);
 			}
 		}
 
-		public void OnWebBrowserDocumentComplete([In] string a)
+		public void OnWebBrowserDocumentComplete([In] string URL)
 		{
 			if (this.m_OnWebBrowserDocumentCompleteDelegate != null)
 			{
-				this.m_OnWebBrowserDocumentCompleteDelegate(a);
+				this.m_OnWebBrowserDocumentCompleteDelegate(URL);
 			}
 		}
 
@@ -184,15 +184,15 @@ namespace ObdeRio
 
 		/// <summary>
 		/// This is the only callback that combines a string with a ref bool. The handler reads the
-		/// first argument and may overwrite b. The value of b after the call goes back to the
-		/// control, which decides whether the default action proceeds. With no handler, b returns
+		/// URL and may overwrite Cancel. The value of Cancel after the call goes back to the
+		/// control, which decides whether the default action proceeds. With no handler, Cancel returns
 		/// exactly as the control sent it.
 		/// </summary>
-		public void OnWebBrowserBeforeNavigate([In] string a, ref bool b)
+		public void OnWebBrowserBeforeNavigate([In] string URL, ref bool Cancel)
 		{
 			if (this.m_OnWebBrowserBeforeNavigateDelegate != null)
 			{
-				this.m_OnWebBrowserBeforeNavigateDelegate(a, ref b);
+				this.m_OnWebBrowserBeforeNavigateDelegate(URL, ref Cancel);
 			}
 		}
 
@@ -201,29 +201,29 @@ namespace ObdeRio
 		/// sees after the call. If the field holds a combined delegate, each handler sees the value
 		/// left by the one before it, and the last write wins. For example, if the first handler
 		/// sets false and the second sets true, the control receives true. This pass-through rule
-		/// applies to every callback that takes ref bool a.
+		/// applies to every callback that takes ref bool Cancel.
 		/// </summary>
-		public void OnDocumentClick(ref bool a)
+		public void OnDocumentClick(ref bool Cancel)
 		{
 			if (this.m_OnDocumentClickDelegate != null)
 			{
-				this.m_OnDocumentClickDelegate(ref a);
+				this.m_OnDocumentClickDelegate(ref Cancel);
 			}
 		}
 
-		public void OnDocumentContextMenu(ref bool a)
+		public void OnDocumentContextMenu(ref bool Cancel)
 		{
 			if (this.m_OnDocumentContextMenuDelegate != null)
 			{
-				this.m_OnDocumentContextMenuDelegate(ref a);
+				this.m_OnDocumentContextMenuDelegate(ref Cancel);
 			}
 		}
 
-		public void OnDocumentKeyPress(ref bool a)
+		public void OnDocumentKeyPress(ref bool Cancel)
 		{
 			if (this.m_OnDocumentKeyPressDelegate != null)
 			{
-				this.m_OnDocumentKeyPressDelegate(ref a);
+				this.m_OnDocumentKeyPressDelegate(ref Cancel);
 			}
 		}
 
@@ -235,11 +235,11 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentControlSelect(ref bool a)
+		public void OnDocumentControlSelect(ref bool Cancel)
 		{
 			if (this.m_OnDocumentControlSelectDelegate != null)
 			{
-				this.m_OnDocumentControlSelectDelegate(ref a);
+				this.m_OnDocumentControlSelectDelegate(ref Cancel);
 			}
 		}
 
@@ -267,19 +267,19 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentBeforeActivate(ref bool a)
+		public void OnDocumentBeforeActivate(ref bool Cancel)
 		{
 			if (this.m_OnDocumentBeforeActivateDelegate != null)
 			{
-				this.m_OnDocumentBeforeActivateDelegate(ref a);
+				this.m_OnDocumentBeforeActivateDelegate(ref Cancel);
 			}
 		}
 
-		public void OnDocumentBeforeDeactivate(ref bool a)
+		public void OnDocumentBeforeDeactivate(ref bool Cancel)
 		{
 			if (this.m_OnDocumentBeforeDeactivateDelegate != null)
 			{
-				this.m_OnDocumentBeforeDeactivateDelegate(ref a);
+				this.m_OnDocumentBeforeDeactivateDelegate(ref Cancel);
 			}
 		}
 
@@ -291,11 +291,11 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentBeforeUpdate(ref bool a)
+		public void OnDocumentBeforeUpdate(ref bool Cancel)
 		{
 			if (this.m_OnDocumentBeforeUpdateDelegate != null)
 			{
-				this.m_OnDocumentBeforeUpdateDelegate(ref a);
+				this.m_OnDocumentBeforeUpdateDelegate(ref Cancel);
 			}
 		}
 
@@ -331,11 +331,11 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentDoubleClick(ref bool a)
+		public void OnDocumentDoubleClick(ref bool Cancel)
 		{
 			if (this.m_OnDocumentDoubleClickDelegate != null)
 			{
-				this.m_OnDocumentDoubleClickDelegate(ref a);
+				this.m_OnDocumentDoubleClickDelegate(ref Cancel);
 			}
 		}
 
@@ -347,19 +347,19 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentDragStart(ref bool a)
+		public void OnDocumentDragStart(ref bool Cancel)
 		{
 			if (this.m_OnDocumentDragStartDelegate != null)
 			{
-				this.m_OnDocumentDragStartDelegate(ref a);
+				this.m_OnDocumentDragStartDelegate(ref Cancel);
 			}
 		}
 
-		public void OnDocumentErrorUpdate(ref bool a)
+		public void OnDocumentErrorUpdate(ref bool Cancel)
 		{
 			if (this.m_OnDocumentErrorUpdateDelegate != null)
 			{
-				this.m_OnDocumentErrorUpdateDelegate(ref a);
+				this.m_OnDocumentErrorUpdateDelegate(ref Cancel);
 			}
 		}
 
@@ -379,11 +379,11 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentHelp(ref bool a)
+		public void OnDocumentHelp(ref bool Cancel)
 		{
 			if (this.m_OnDocumentHelpDelegate != null)
 			{
-				this.m_OnDocumentHelpDelegate(ref a);
+				this.m_OnDocumentHelpDelegate(ref Cancel);
 			}
 		}
 
@@ -427,11 +427,11 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentMouseWheel(ref bool a)
+		public void OnDocumentMouseWheel(ref bool Cancel)
 		{
 			if (this.m_OnDocumentMouseWheelDelegate != null)
 			{
-				this.m_OnDocumentMouseWheelDelegate(ref a);
+				this.m_OnDocumentMouseWheelDelegate(ref Cancel);
 			}
 		}
 
@@ -459,11 +459,11 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentRowExit(ref bool a)
+		public void OnDocumentRowExit(ref bool Cancel)
 		{
 			if (this.m_OnDocumentRowExitDelegate != null)
 			{
-				this.m_OnDocumentRowExitDelegate(ref a);
+				this.m_OnDocumentRowExitDelegate(ref Cancel);
 			}
 		}
 
@@ -491,19 +491,19 @@ namespace ObdeRio
 			}
 		}
 
-		public void OnDocumentselectstart(ref bool a)
+		public void OnDocumentselectstart(ref bool Cancel)
 		{
 			if (this.m_OnDocumentselectstartDelegate != null)
 			{
-				this.m_OnDocumentselectstartDelegate(ref a);
+				this.m_OnDocumentselectstartDelegate(ref Cancel);
 			}
 		}
 
-		public void OnDocumentStop(ref bool a)
+		public void OnDocumentStop(ref bool Cancel)
 		{
 			if (this.m_OnDocumentStopDelegate != null)
 			{
-				this.m_OnDocumentStopDelegate(ref a);
+				this.m_OnDocumentStopDelegate(ref Cancel);
 			}
 		}
 
