@@ -29,17 +29,17 @@ namespace ObdeRio
     /// <summary>
     /// Source-event interfaces. They declare no members: the classes that implement them hold none.
     /// </summary>
-    [TypeLibType(16), ComVisible(false)]
+    [TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
     public interface __FenneVoControl_Event
     {
     }
 
-    [ComEventInterface(typeof(__FenneVoBrowser), typeof(__FenneVoBrowser_EventProvider)), TypeLibType(16), ComVisible(false)]
+    [ComEventInterface(typeof(__FenneVoBrowser), typeof(__FenneVoBrowser_EventProvider)), TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
     public interface __FenneVoBrowser_Event
     {
     }
 
-    [TypeLibType(16), ComVisible(false)]
+    [TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
     public interface __SODocuments_Event
     {
     }

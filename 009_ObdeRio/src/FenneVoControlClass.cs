@@ -5,7 +5,7 @@ namespace ObdeRio
     /// <summary>
     /// TypeLibType 32 marks this coclass as a control; its events come from __FenneVoControl.
     /// </summary>
-    [Guid("DE8BCBFF-F6A6-43E5-8B62-391572F9C1E5"), TypeLibType(32), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("ObdeRio.__FenneVoControl\0\0"), ComImport]
+    [Guid("DE8BCBFF-F6A6-43E5-8B62-391572F9C1E5"), TypeLibType(TypeLibTypeFlags.FControl), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("ObdeRio.__FenneVoControl\0\0"), ComImport]
     public class FenneVoControlClass : _FenneVoControl, FenneVoControl, __FenneVoControl_Event
     {
         /// <summary>

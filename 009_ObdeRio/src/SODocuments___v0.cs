@@ -10,7 +10,7 @@ namespace ObdeRio
     /// Dispatch-only view of the documents collection (TypeLibType 16) that, unlike _SODocuments,
     /// also exposes the properties.
     /// </summary>
-    [Guid("FA15E161-8A92-4336-806E-FAAA7EB7BCA3"), TypeLibType(16), ComImport]
+    [Guid("FA15E161-8A92-4336-806E-FAAA7EB7BCA3"), TypeLibType(TypeLibTypeFlags.FHidden), ComImport]
     public interface SODocuments___v0 : IEnumerable
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1610809348)]
@@ -47,7 +47,7 @@ namespace ObdeRio
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1610809351)]
         void Remove([In] short Index);
 
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(64), DispId(-4)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(TypeLibFuncFlags.FHidden), DispId(-4)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler,
             MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         IEnumerator GetEnumerator();

@@ -6,7 +6,7 @@ namespace ObdeRio
     /// <summary>
     /// Browser default interface; FenneVoBrowserClass implements every member with the same DispIds.
     /// </summary>
-    [Guid("47200ABD-A651-4DEC-95DE-372E4AA4A6C9"), TypeLibType(4304), ComImport]
+    [Guid("47200ABD-A651-4DEC-95DE-372E4AA4A6C9"), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FHidden), ComImport]
     public interface _FenneVoBrowser
     {
         /// <summary>

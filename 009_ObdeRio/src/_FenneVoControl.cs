@@ -5,7 +5,7 @@ namespace ObdeRio
     /// <summary>
     /// Session control interface implemented by FenneVoControlClass.
     /// </summary>
-    [Guid("3DFF8696-A825-41B5-A54C-058824718EAA"), TypeLibType(4304), ComImport]
+    [Guid("3DFF8696-A825-41B5-A54C-058824718EAA"), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FHidden), ComImport]
     public interface _FenneVoControl
     {
         /// <summary>

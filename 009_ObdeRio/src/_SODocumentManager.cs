@@ -5,7 +5,7 @@ namespace ObdeRio
     /// <summary>
     /// Dual, nonextensible default interface (TypeLibType 4304) of the document manager coclass.
     /// </summary>
-    [Guid("DF4FB718-6C42-455B-A352-A058ED988727"), TypeLibType(4304), ComImport]
+    [Guid("DF4FB718-6C42-455B-A352-A058ED988727"), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FHidden), ComImport]
     public interface _SODocumentManager
     {
         /// <summary>

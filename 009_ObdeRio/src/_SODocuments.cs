@@ -10,7 +10,7 @@ namespace ObdeRio
     /// Default interface of the documents collection; it has no properties, so the flags and Count
     /// are reached only through SODocuments___v0.
     /// </summary>
-    [Guid("04E1405B-3DB0-4C89-955C-67541F732339"), TypeLibType(4304), ComImport]
+    [Guid("04E1405B-3DB0-4C89-955C-67541F732339"), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FHidden), ComImport]
     public interface _SODocuments : IEnumerable
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1610809348)]
@@ -28,7 +28,7 @@ namespace ObdeRio
         /// <summary>
         /// DispId -4 lets foreach enumerate the collection through IEnumVARIANT.
         /// </summary>
-        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(64), DispId(-4)]
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), TypeLibFunc(TypeLibFuncFlags.FHidden), DispId(-4)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler,
             MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         IEnumerator GetEnumerator();

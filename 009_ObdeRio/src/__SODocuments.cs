@@ -8,7 +8,7 @@ namespace ObdeRio
     /// InterfaceType 2 makes this a dispinterface, so events are dispatched by DispId 1 to 3 and
     /// must keep those ids.
     /// </summary>
-    [Guid("D121D087-9FF0-419E-89B0-19E5D0F0E49F"), InterfaceType(2), TypeLibType(4240), ComImport]
+    [Guid("D121D087-9FF0-419E-89B0-19E5D0F0E49F"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FHidden), ComImport]
     public interface __SODocuments
     {
         /// <summary>
