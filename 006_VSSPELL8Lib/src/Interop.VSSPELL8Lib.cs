@@ -7,7 +7,7 @@ namespace VSSPELL8Lib
 	/// Events arrive through IDispatch and are matched by DispId, not by method order, so each
 	/// DispId must keep the number the component uses for that event.
 	/// </summary>
-	[ComImport, Guid("ED3312CC-FA7A-496A-9AEA-8733C9558910"), TypeLibType(4096), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
+	[ComImport, Guid("ED3312CC-FA7A-496A-9AEA-8733C9558910"), TypeLibType(TypeLibTypeFlags.FDispatchable), InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	public interface _IVSSpellEvents
 	{
 		[DispId(1), MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]

@@ -25,9 +25,9 @@ namespace VSSPELL8Lib {
         /// The argument is passed by reference, so a value the handler writes to it can flow back
         /// to the component.
         /// </summary>
-        public void BadWord(ref short a) {
+        public void BadWord(ref short Problem) {
             if ((m_BadWordDelegate != null)) {
-                m_BadWordDelegate(ref a);
+                m_BadWordDelegate(ref Problem);
             }
         }
         public void Changed() {
@@ -35,9 +35,9 @@ namespace VSSPELL8Lib {
                 m_ChangedDelegate();
             }
         }
-        public void Complete(ref short a) {
+        public void Complete(ref short Cancelled) {
             if ((m_CompleteDelegate != null)) {
-                m_CompleteDelegate(ref a);
+                m_CompleteDelegate(ref Cancelled);
             }
         }
         public void OptionBtnClick() {
@@ -45,9 +45,9 @@ namespace VSSPELL8Lib {
                 m_OptionBtnClickDelegate();
             }
         }
-        public void Suggestion(ref short a, ref short b) {
+        public void Suggestion(ref short Problem, ref short Cancel) {
             if ((m_SuggestionDelegate != null)) {
-                m_SuggestionDelegate(ref a, ref b);
+                m_SuggestionDelegate(ref Problem, ref Cancel);
             }
         }
         public void HelpBtnClick() {
@@ -55,28 +55,28 @@ namespace VSSPELL8Lib {
                 m_HelpBtnClickDelegate();
             }
         }
-        public void DialogAction(ref short a) {
+        public void DialogAction(ref short Action) {
             if ((m_DialogActionDelegate != null)) {
-                m_DialogActionDelegate(ref a);
+                m_DialogActionDelegate(ref Action);
             }
         }
-        public void Checking(ref short a) {
+        public void Checking(ref short Cancel) {
             if ((m_CheckingDelegate != null)) {
-                m_CheckingDelegate(ref a);
+                m_CheckingDelegate(ref Cancel);
             }
         }
         /// <summary>
-        /// Only c is by reference. The handler can read a and b but cannot change them for the
-        /// caller.
+        /// Only Cancel is by reference. The handler can read SelStart and SelLength but cannot change
+        /// them for the caller.
         /// </summary>
-        public void TypingError(int a, int b, ref short c) {
+        public void TypingError(int SelStart, int SelLength, ref short Cancel) {
             if ((m_TypingErrorDelegate != null)) {
-                m_TypingErrorDelegate(a, b, ref c);
+                m_TypingErrorDelegate(SelStart, SelLength, ref Cancel);
             }
         }
-        public void TypingOK(int a, int b) {
+        public void TypingOK(int SelStart, int SelLength) {
             if ((m_TypingOKDelegate != null)) {
-                m_TypingOKDelegate(a, b);
+                m_TypingOKDelegate(SelStart, SelLength);
             }
         }
         /// <summary>
@@ -119,13 +119,13 @@ namespace VSSPELL8Lib {
     /// </summary>
     [ComImport()]
     [Guid("3BBD30C1-E467-4EC9-9DC4-8A8D22E85FE0")]
-    [TypeLibType(((short)(4160)))]
+    [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual)]
     public interface IVSSpell {
         /// <summary>
         /// -552 is the standard OLE dispatch ID for an About box.
         /// </summary>
         [DispId(-552)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         void About();
         /// <summary>
         /// -512 is the standard OLE font property ID. Only a by-value setter is declared, so the
@@ -178,12 +178,12 @@ namespace VSSPELL8Lib {
     /// </summary>
     [ComImport()]
     [Guid("D171451B-94CB-4952-98E9-77D25F23F10D")]
-    [ClassInterface(((short)(0)))]
-    [TypeLibType(((short)(2)))]
+    [ClassInterface(ClassInterfaceType.None)]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComSourceInterfaces("VSSPELL8Lib._IVSSpellEvents\0\0")]
     public class VSSpellClass : IVSSpell, VSSpell, _IVSSpellEvents_Event {
         [MethodImpl(MethodImplOptions.InternalCall)]
-        [TypeLibFunc(((short)(64)))]
+        [TypeLibFunc(TypeLibFuncFlags.FHidden)]
         [DispId(-552)]
         public virtual extern void About();
         [MethodImpl(MethodImplOptions.InternalCall)]

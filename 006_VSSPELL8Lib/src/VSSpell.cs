@@ -12,7 +12,7 @@ namespace VSSPELL8Lib {
     /// Source-event interface of VSSpellClass. It declares no members: the class holds none.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public interface _IVSSpellEvents_Event {
     }
 }
