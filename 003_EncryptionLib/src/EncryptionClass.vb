@@ -78,7 +78,8 @@ Public Class EncryptionClass
 
     Public Function CreateGUID() As String
 
-        Dim Date1, Str1 As String
+        Dim Date1 As String
+        Dim RndLength As Integer
 
         Date1 = Now
         'Remove special characters
@@ -87,8 +88,8 @@ Public Class EncryptionClass
         Date1 = Replace(Date1, ":", "")
         Date1 = Replace(Date1, ":", "")
 
-        Str1 = 32 - Len(Date1)
-        Date1 = Date1 & CreateCryptoRndID(Str1)
+        RndLength = 32 - Len(Date1)
+        Date1 = Date1 & CreateCryptoRndID(RndLength)
 
         Return Date1
 
