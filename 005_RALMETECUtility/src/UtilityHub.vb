@@ -220,11 +220,9 @@ Public Class WebControlOperations
     End Function
 
     Public Function HtmlTextWriterToString(ByVal Output As HtmlTextWriter) As String
-        Dim sb As New StringBuilder
-        Dim sw As New StringWriter(sb)
         ' This cast only works for writers whose inner writer is a StringWriter, such as those
         ' from CreateNewHtmlTextWriter; any other writer throws InvalidCastException.
-        sw = CType(Output.InnerWriter, StringWriter)
+        Dim sw As StringWriter = CType(Output.InnerWriter, StringWriter)
         Return sw.ToString()
     End Function
 
