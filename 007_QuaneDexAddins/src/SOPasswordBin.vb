@@ -81,7 +81,7 @@ Public NotInheritable Class SOPasswordBin
             .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Rename, hasItems And CanPaste)
             .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Cut, hasItems And CanPaste)
             .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Print, True)
-            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_SelectAll, (1 And CanPaste))
+            .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_SelectAll, CanPaste)
             .SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_SpellCheck, False)
         End With
 
@@ -148,7 +148,7 @@ Public NotInheritable Class SOPasswordBin
         AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Find, True)
     End Sub
 
-    Private Sub ToolBar1_ButtonClick(ByVal z As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles _
+    Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles _
     ToolBar1.ItemClicked
 
 
@@ -207,23 +207,23 @@ Public NotInheritable Class SOPasswordBin
 
 #Region "Menu"
 
-    Private Sub MenuItemPaste_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemPaste.Click
+    Private Sub MenuItemPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemPaste.Click
         SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Paste)
     End Sub
 
-    Private Sub MenuItemDelete_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemDelete.Click
+    Private Sub MenuItemDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemDelete.Click
         SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Delete)
     End Sub
 
-    Private Sub MenuItemCopy_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemCopy.Click
+    Private Sub MenuItemCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemCopy.Click
         SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Copy)
     End Sub
 
-    Private Sub MenuItemCut_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemCut.Click
+    Private Sub MenuItemCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemCut.Click
         SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_Cut)
     End Sub
 
-    Private Sub MenuItemSelectAll_Click(ByVal z As System.Object, ByVal e As System.EventArgs) Handles MenuItemSelectAll.Click
+    Private Sub MenuItemSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSelectAll.Click
         SOPasswordBin_Addin_OptionCommandRequest(AppOptionsCommand.soaOptionsCMD_SelectAll)
     End Sub
 #End Region
@@ -246,31 +246,31 @@ Public NotInheritable Class SOPasswordBin
     End Sub
 
 
-    Private Sub TextBox1_KeyUp(ByVal z As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp
+    Private Sub TextBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp
         _App.UpdateTitle()
     End Sub
 
-    Private Sub ToolBar1_GotFocus(ByVal z As System.Object, ByVal e As System.EventArgs) Handles ToolBar1.GotFocus
+    Private Sub ToolBar1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolBar1.GotFocus
         SetAddinFocus(SOPasswordBinApplication.EnumFocusMode.ListFocus)
     End Sub
 
-    Private Sub ListView1_GotFocus(ByVal z As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListView1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
         SetAddinFocus(SOPasswordBinApplication.EnumFocusMode.ListFocus)
     End Sub
 
-    Private Sub TextBox1_GotFocus(ByVal z As System.Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
+    Private Sub TextBox1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
         AddIn.SetFocus()
         AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Find, False)
         AddIn.SupportsOptionCommand(AppOptionsCommand.soaOptionsCMD_Paste, False)
     End Sub
 
 
-    Private Sub TextBox1_TextChanged(ByVal z As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' While _App reports busy, changes to the box are not copied back into Subject.
         If Not _App.IsBusy Then _App.Subject = TextBox1.Text
     End Sub
 
-    Private Sub TextBox1_DragOver(ByVal z As Object, ByVal e As System.Windows.Forms.DragEventArgs) _
+    Private Sub TextBox1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) _
           Handles TextBox1.DragOver
 
         If e.Data.GetDataPresent(DataFormats.Text) Then
@@ -280,7 +280,7 @@ Public NotInheritable Class SOPasswordBin
         End If
     End Sub
 
-    Private Sub TextBox1_DragDrop(ByVal z As Object, ByVal e As System.Windows.Forms.DragEventArgs) _
+    Private Sub TextBox1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) _
            Handles TextBox1.DragDrop
 
         If e.Data.GetDataPresent(DataFormats.Text) Then
@@ -303,7 +303,7 @@ Public NotInheritable Class SOPasswordBin
 
     End Sub
 
-    Private Sub SOPasswordBin_GotFocus(ByVal z As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
+    Private Sub SOPasswordBin_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
         SetAddinFocus(SOPasswordBinApplication.EnumFocusMode.ListFocus)
     End Sub
 
@@ -407,7 +407,7 @@ Public NotInheritable Class SOPasswordBin
         End Try
     End Sub
 
-    Private Sub _App_OnUpdateTitle1(ByVal T As String, ByVal PercentTitle As String) Handles _App.OnUpdateTitle
+    Private Sub _App_OnUpdateTitle(ByVal T As String, ByVal PercentTitle As String) Handles _App.OnUpdateTitle
         ' Assigns only on a real change, so repeated title updates with the same text do not reach
         ' the host.
         If AddIn.Title <> T Then AddIn.Title = T

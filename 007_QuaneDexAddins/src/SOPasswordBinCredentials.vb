@@ -15,16 +15,16 @@ Public Class SOPasswordBinCredentials
         _pbc.Tables(0).Clear()
     End Sub
 
-    Public Sub SetDataGrid(ByVal e As System.Windows.Forms.DataGridView)
+    Public Sub SetDataGrid(ByVal Grid As System.Windows.Forms.DataGridView)
 
 
-        e.Rows.Clear()
+        Grid.Rows.Clear()
         Dim row As System.Data.DataRow
         Dim idx As Integer
         For Each row In _pbc.Tables(0).Rows
 
-            idx = e.Rows.Add()
-            With e.Rows(idx)
+            idx = Grid.Rows.Add()
+            With Grid.Rows(idx)
                 .Cells(0).Value = row.Item(0)
                 .Cells(1).Value = row.Item(1)
             End With
@@ -32,11 +32,11 @@ Public Class SOPasswordBinCredentials
 
     End Sub
 
-    Public Sub FromDataGrid(ByVal e As System.Windows.Forms.DataGridView)
+    Public Sub FromDataGrid(ByVal Grid As System.Windows.Forms.DataGridView)
         Clear()
         Dim row As System.Windows.Forms.DataGridViewRow
         Dim name, value As String
-        For Each row In e.Rows
+        For Each row In Grid.Rows
             Try
 
                 name = ""
@@ -51,19 +51,19 @@ Public Class SOPasswordBinCredentials
 
     End Sub
 
-    Private lkp As String = "YOUR_ENCRYPTION_KEY"
+    Private _Passphrase As String = "YOUR_ENCRYPTION_KEY"
     Public Sub FromString(ByVal s As String)
-        Dim e As New EncryptionLib.EncryptionClass
-        Dim sr As New System.IO.StringReader(e.UnEncrypt(s, lkp))
+        Dim Crypto As New EncryptionLib.EncryptionClass
+        Dim sr As New System.IO.StringReader(Crypto.UnEncrypt(s, _Passphrase))
         Clear()
         _pbc.ReadXml(sr)
     End Sub
 
 
     Friend Function DataToString() As String
-        Dim e As New EncryptionLib.EncryptionClass
+        Dim Crypto As New EncryptionLib.EncryptionClass
 
-        Return e.Encrypt(_pbc.GetXml(), lkp)
+        Return Crypto.Encrypt(_pbc.GetXml(), _Passphrase)
 
     End Function
 
