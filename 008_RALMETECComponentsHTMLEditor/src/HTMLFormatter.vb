@@ -339,7 +339,7 @@ Public Class HTMLContext
     End Function
     Public Function CanSelectAll() As Boolean
         Try
-            Return CType(Document.body.innerText.Length > 0, Boolean)
+            Return Document.body.innerText.Length > 0
         Catch
             Return False
         End Try
