@@ -35,10 +35,10 @@ Namespace Utility
         Public Function GetDiskSerialNo(ByVal PathName As String) As String
             Dim sVol As String = Space(MAX_PATH)
             Dim dwReturn As String, lpSerialNumber As Integer
-            Dim lLen As Integer, sFile As String
-            Dim dwSerial As Short, dwMaxLen As Short
-            Dim dwFlags As Integer, sFileSysName As String = Space(32)
-            Dim iNulPos As Short, lpVolumeSerialNumber As Integer
+            Dim sSerialHigh As String
+            Dim dwSerialHigh As Short, dwSerialLow As Short
+            Dim sFileSysName As String = Space(32)
+            Dim iNulPos As Short
             Dim lpMaximumComponentLength As Integer, lpFileSystemFlags As Integer
             Dim lR As Integer
 
@@ -60,13 +60,13 @@ Namespace Utility
                 Return dwReturn
             End If
 
-            dwSerial = HiWord(lpSerialNumber)
-            dwMaxLen = LoWord(lpSerialNumber)
+            dwSerialHigh = HiWord(lpSerialNumber)
+            dwSerialLow = LoWord(lpSerialNumber)
 
-            sFile = Hex(dwSerial).PadLeft(4, "0"c)
-            Dim FileName As String = Hex(dwMaxLen).PadLeft(4, "0"c)
+            sSerialHigh = Hex(dwSerialHigh).PadLeft(4, "0"c)
+            Dim sSerialLow As String = Hex(dwSerialLow).PadLeft(4, "0"c)
 
-            dwReturn = sFile & "-" & FileName
+            dwReturn = sSerialHigh & "-" & sSerialLow
             Return dwReturn
 
         End Function
@@ -110,8 +110,7 @@ Namespace Utility
         ''' </summary>
         Private Function HiWord(ByVal dw As Integer) As Short
 
-            Dim Result As Short = CShort(((dw And &HFFFF0000) \ &H10000))
-            Return Result
+            Return CShort(((dw And &HFFFF0000) \ &H10000))
         End Function
 
         ''' <summary>
