@@ -48,7 +48,7 @@ namespace AxVSSPELL8Lib {
 
         protected override void AttachInterfaces() {
             try {
-                this.ocx = ((VSSPELL8Lib.IVSSpell)(this.GetOcx()));
+                this.ocx = (VSSPELL8Lib.IVSSpell)this.GetOcx();
             }
             catch (Exception) {
             }

@@ -1,6 +1,5 @@
 namespace AxVSSPELL8Lib {
     using System;
-    using System.Security;
     using System.Windows.Forms;
     using System.Runtime.InteropServices;
     
@@ -8,7 +7,7 @@ namespace AxVSSPELL8Lib {
     /// Exposes only _IVSSpellEvents to COM. Each method turns one component notification into an
     /// event on the parent control, passing the parent as sender.
     /// </summary>
-    [System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
+    [ClassInterface(ClassInterfaceType.None)]
     public class AxVSSpellEventMulticaster : VSSPELL8Lib._IVSSpellEvents {
         
         private AxVSSpell parent;
