@@ -76,8 +76,8 @@ Public Class SOInstallPackage
 
     Public Function Update(ByVal c As SOInstallClient) As Boolean
         Success = True
-        Dim I As New SOInstaller
-        I.UseDownloadCheckPoint = c.UseDownloadCheckPoint
+        Dim oInstaller As New SOInstaller
+        oInstaller.UseDownloadCheckPoint = c.UseDownloadCheckPoint
         Dim DownloadCounter As Integer
         Dim itm As SOInstallItem = Nothing
         UpdateCanceled = False
@@ -85,7 +85,7 @@ Public Class SOInstallPackage
         'download all files first
         For Each itm In _Items
             DownloadCounter += 1
-            If I.ByPassDownload(itm.BinFolder, itm.Filename) Then
+            If oInstaller.ByPassDownload(itm.BinFolder, itm.Filename) Then
                 itm.ByPassDownload = True
             Else
                 'SOInstaller cancel download
@@ -97,7 +97,7 @@ Public Class SOInstallPackage
 
                 Try : RaiseEvent Progress(CInt((DownloadCounter / _Items.Count) * 100)) : Catch : End Try
                 Try : RaiseEvent Status("Downloading..." & itm.Filename) : Catch : End Try
-                If Not I.Download(itm.BinFolder, itm.DownloadURLPath) Then
+                If Not oInstaller.Download(itm.BinFolder, itm.DownloadURLPath) Then
                     itm.Success = False
                     Success = False
                     Return False
@@ -112,16 +112,16 @@ Public Class SOInstallPackage
                 'all downloads succeeded at CheckPoint, so move the files to install folder
                 For Each itm In _Items
                     If Not itm.ByPassDownload Then
-                        If f.FileExist(I.GetCheckPointFolder(itm.BinFolder) & itm.Filename) Then
+                        If f.FileExist(oInstaller.GetCheckPointFolder(itm.BinFolder) & itm.Filename) Then
                             If Not itm.Success Then
                                 Success = False
-                                f.DeleteFile(I.GetCheckPointFolder(itm.BinFolder) & itm.Filename)
+                                f.DeleteFile(oInstaller.GetCheckPointFolder(itm.BinFolder) & itm.Filename)
                             End If
                         End If
                     End If
                 Next
                 For Each itm In _Items
-                    I.RollUpCheckPointFolder(itm.BinFolder)
+                    oInstaller.RollUpCheckPointFolder(itm.BinFolder)
                 Next
             End If
         End If
@@ -130,17 +130,17 @@ Public Class SOInstallPackage
     End Function
 
     Friend Function RollUpFailedUpdate() As Boolean
-        Dim I As New SOInstaller
+        Dim oInstaller As New SOInstaller
         Dim itm As SOInstallItem
         For Each itm In _Items
-            I.RollUpFailedUpdate(itm.BinFolder)
+            oInstaller.RollUpFailedUpdate(itm.BinFolder)
         Next
     End Function
 
     Public Function RollOutUpdate() As Boolean
         Dim cancel As Boolean
         Dim counter As Integer
-        Dim I As New SOInstaller
+        Dim oInstaller As New SOInstaller
 
         Try : RaiseEvent Status("Rolling out new updates.") : Catch : End Try
 
@@ -151,10 +151,10 @@ Public Class SOInstallPackage
             Try : RaiseEvent BeforeRollout(itm, cancel) : Catch : End Try
             Try : RaiseEvent Progress(CInt((counter / _Items.Count) * 100)) : Catch : End Try
             If Not cancel Then
-                If Not I.RollOutUpdate(itm.BinFolder) And itm.Critical Then
+                If Not oInstaller.RollOutUpdate(itm.BinFolder) And itm.Critical Then
                     ' A failed roll-out leaves the Install folder; one that an earlier item of the
                     ' same bin folder already rolled out is gone.
-                    If New RALMETEC.Utility.FileOperations().FolderExist(I.GetInstallFolder(itm.BinFolder)) Then Return False
+                    If New RALMETEC.Utility.FileOperations().FolderExist(oInstaller.GetInstallFolder(itm.BinFolder)) Then Return False
                 End If
             End If
         Next
