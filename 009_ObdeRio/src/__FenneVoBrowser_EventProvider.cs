@@ -44,7 +44,7 @@ namespace ObdeRio
         /// </summary>
         public void OnNavigate(string url)
         {
-            if ((m_OnNavigateDelegate != null))
+            if (m_OnNavigateDelegate != null)
             {
                 m_OnNavigateDelegate(url);
             }
@@ -52,7 +52,7 @@ namespace ObdeRio
 
         public void OnStop()
         {
-            if ((m_OnStopDelegate != null))
+            if (m_OnStopDelegate != null)
             {
                 m_OnStopDelegate();
             }
@@ -60,7 +60,7 @@ namespace ObdeRio
 
         public void OnClose()
         {
-            if ((m_OnCloseDelegate != null))
+            if (m_OnCloseDelegate != null)
             {
                 m_OnCloseDelegate();
             }
@@ -68,7 +68,7 @@ namespace ObdeRio
 
         public void OnRefresh()
         {
-            if ((m_OnRefreshDelegate != null))
+            if (m_OnRefreshDelegate != null)
             {
                 m_OnRefreshDelegate();
             }
@@ -76,7 +76,7 @@ namespace ObdeRio
 
         public void OnBack()
         {
-            if ((m_OnBackDelegate != null))
+            if (m_OnBackDelegate != null)
             {
                 m_OnBackDelegate();
             }
@@ -84,7 +84,7 @@ namespace ObdeRio
 
         public void OnForward()
         {
-            if ((m_OnForwardDelegate != null))
+            if (m_OnForwardDelegate != null)
             {
                 m_OnForwardDelegate();
             }
@@ -92,7 +92,7 @@ namespace ObdeRio
 
         public void OnHome()
         {
-            if ((m_OnHomeDelegate != null))
+            if (m_OnHomeDelegate != null)
             {
                 m_OnHomeDelegate();
             }
@@ -100,7 +100,7 @@ namespace ObdeRio
 
         public void OnCloseDocument()
         {
-            if ((m_OnCloseDocumentDelegate != null))
+            if (m_OnCloseDocumentDelegate != null)
             {
                 m_OnCloseDocumentDelegate();
             }
@@ -108,7 +108,7 @@ namespace ObdeRio
 
         public void OnWriteIn(string html)
         {
-            if ((m_OnWriteInDelegate != null))
+            if (m_OnWriteInDelegate != null)
             {
                 m_OnWriteInDelegate(html);
             }
@@ -120,7 +120,7 @@ namespace ObdeRio
         /// </summary>
         public void OnIsBusyRequest(ref bool fIsBusy)
         {
-            if ((m_OnIsBusyRequestDelegate != null))
+            if (m_OnIsBusyRequestDelegate != null)
             {
                 m_OnIsBusyRequestDelegate(ref fIsBusy);
             }
@@ -128,7 +128,7 @@ namespace ObdeRio
 
         public void OnExecute(SHDocVw.OLECMDID nCmdID, SHDocVw.OLECMDEXECOPT nCmdExecOpt)
         {
-            if ((m_OnExecuteDelegate != null))
+            if (m_OnExecuteDelegate != null)
             {
                 m_OnExecuteDelegate(nCmdID, nCmdExecOpt);
             }
@@ -184,7 +184,7 @@ namespace ObdeRio
             {
                 // Null before the first add and again after the last remove. Init rebuilds the
                 // connection point and the sink list together.
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -209,13 +209,13 @@ namespace ObdeRio
             {
                 // Null before any add and after the last sink was removed. A remove then does
                 // nothing, as it also does when no sink holds an equal handler.
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         // Delegate Equals matches on target and method, so only an equal delegate
                         // unsubscribes. A handler added twice has two sinks, and one remove call
                         // drops only the first match in list order.
@@ -231,7 +231,7 @@ namespace ObdeRio
                             // other sink is still advised on the shared connection point and it
                             // must stay open. With three sinks, count is 3 and two remain. With
                             // one, count is 1 and the list is now empty.
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -243,7 +243,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -259,7 +259,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -281,18 +281,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnStopDelegate != null && sinkHelper.m_OnStopDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -301,7 +301,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -312,7 +312,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -330,18 +330,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnCloseDelegate != null && sinkHelper.m_OnCloseDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -350,7 +350,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -361,7 +361,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -379,18 +379,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnRefreshDelegate != null && sinkHelper.m_OnRefreshDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -399,7 +399,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -410,7 +410,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -428,18 +428,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnBackDelegate != null && sinkHelper.m_OnBackDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -448,7 +448,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -459,7 +459,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -477,18 +477,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnForwardDelegate != null && sinkHelper.m_OnForwardDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -497,7 +497,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -508,7 +508,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -526,18 +526,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnHomeDelegate != null && sinkHelper.m_OnHomeDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -546,7 +546,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -557,7 +557,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -575,18 +575,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnCloseDocumentDelegate != null && sinkHelper.m_OnCloseDocumentDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -595,7 +595,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -606,7 +606,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -624,18 +624,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnWriteInDelegate != null && sinkHelper.m_OnWriteInDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -644,7 +644,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -659,7 +659,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -677,18 +677,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnIsBusyRequestDelegate != null && sinkHelper.m_OnIsBusyRequestDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -697,7 +697,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -708,7 +708,7 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
@@ -726,18 +726,18 @@ namespace ObdeRio
 
             lock (this)
             {
-                if ((m_aEventSinkHelpers != null))
+                if (m_aEventSinkHelpers != null)
                 {
                     int count = m_aEventSinkHelpers.Count;
                     int index = 0;
-                    while ((index < count))
+                    while (index < count)
                     {
-                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = ((ObdeRio.__FenneVoBrowser_SinkHelper)(m_aEventSinkHelpers[index]));
+                        ObdeRio.__FenneVoBrowser_SinkHelper sinkHelper = (ObdeRio.__FenneVoBrowser_SinkHelper)m_aEventSinkHelpers[index];
                         if (sinkHelper.m_OnExecuteDelegate != null && sinkHelper.m_OnExecuteDelegate.Equals(handler))
                         {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
-                            if ((count > 1))
+                            if (count > 1)
                             {
                                 break;
                             }
@@ -746,7 +746,7 @@ namespace ObdeRio
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        index = (index + 1);
+                        index = index + 1;
                     }
                 }
             }
@@ -758,7 +758,7 @@ namespace ObdeRio
         /// </summary>
         public __FenneVoBrowser_EventProvider(object container)
         {
-            m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(container));
+            m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)container;
         }
 
         /// <summary>
