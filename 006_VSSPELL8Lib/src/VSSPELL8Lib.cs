@@ -26,42 +26,42 @@ namespace VSSPELL8Lib {
         /// to the component.
         /// </summary>
         public void BadWord(ref short Problem) {
-            if ((m_BadWordDelegate != null)) {
+            if (m_BadWordDelegate != null) {
                 m_BadWordDelegate(ref Problem);
             }
         }
         public void Changed() {
-            if ((m_ChangedDelegate != null)) {
+            if (m_ChangedDelegate != null) {
                 m_ChangedDelegate();
             }
         }
         public void Complete(ref short Cancelled) {
-            if ((m_CompleteDelegate != null)) {
+            if (m_CompleteDelegate != null) {
                 m_CompleteDelegate(ref Cancelled);
             }
         }
         public void OptionBtnClick() {
-            if ((m_OptionBtnClickDelegate != null)) {
+            if (m_OptionBtnClickDelegate != null) {
                 m_OptionBtnClickDelegate();
             }
         }
         public void Suggestion(ref short Problem, ref short Cancel) {
-            if ((m_SuggestionDelegate != null)) {
+            if (m_SuggestionDelegate != null) {
                 m_SuggestionDelegate(ref Problem, ref Cancel);
             }
         }
         public void HelpBtnClick() {
-            if ((m_HelpBtnClickDelegate != null)) {
+            if (m_HelpBtnClickDelegate != null) {
                 m_HelpBtnClickDelegate();
             }
         }
         public void DialogAction(ref short Action) {
-            if ((m_DialogActionDelegate != null)) {
+            if (m_DialogActionDelegate != null) {
                 m_DialogActionDelegate(ref Action);
             }
         }
         public void Checking(ref short Cancel) {
-            if ((m_CheckingDelegate != null)) {
+            if (m_CheckingDelegate != null) {
                 m_CheckingDelegate(ref Cancel);
             }
         }
@@ -70,12 +70,12 @@ namespace VSSPELL8Lib {
         /// them for the caller.
         /// </summary>
         public void TypingError(int SelStart, int SelLength, ref short Cancel) {
-            if ((m_TypingErrorDelegate != null)) {
+            if (m_TypingErrorDelegate != null) {
                 m_TypingErrorDelegate(SelStart, SelLength, ref Cancel);
             }
         }
         public void TypingOK(int SelStart, int SelLength) {
-            if ((m_TypingOKDelegate != null)) {
+            if (m_TypingOKDelegate != null) {
                 m_TypingOKDelegate(SelStart, SelLength);
             }
         }
