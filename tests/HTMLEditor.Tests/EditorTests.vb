@@ -1,4 +1,4 @@
-' H1-H9: the HTML editor in a form under Xvfb, over the browser-control and mshtml stand-ins.
+' The HTML editor in a form under Xvfb, over the browser-control and mshtml stand-ins.
 Public Class EditorTests
     Implements IDisposable
 

@@ -1,4 +1,4 @@
-' J4, J10, J11, J15, J17: the data helper, search, argument XML and the default HTML render.
+' The data helper, search, argument XML and the default HTML render.
 Public Class DataTests
 
     Private Shared Function People() As DataSet

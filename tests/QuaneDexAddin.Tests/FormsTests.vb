@@ -1,4 +1,4 @@
-' J12-J14, J16: printing, workspace automation, the spell-check wrapper and the utility class.
+' Printing, workspace automation, the spell-check wrapper and the utility class.
 Public Class FormsTests
 
     Private Shared Function CountPages(doc As SOPrint) As Integer

@@ -1,4 +1,4 @@
-' J1-J9: the host drives SOController, and each base class hands the requests on as Addin_* events.
+' The host drives SOController, and each base class hands the requests on as Addin_* events.
 Public Class RecordingWorkspace
     Inherits SOWorkSpaceAddin
     Public ReadOnly Seen As New List(Of String)

@@ -1,6 +1,6 @@
 Imports QuaneDex.Addins
 
-' P1-P7: the Password Bin driven through SOController as its host drives it.
+' The Password Bin driven through SOController as its host drives it.
 Public Class PasswordBinTests
 
     ''' <summary>The host's side: its node title, dirty mark, status and command support.</summary>

@@ -1,4 +1,4 @@
-' I1-I4: downloads from file URLs into a bin folder's Install folder, the install instructions,
+' Downloads from file URLs into a bin folder's Install folder, the install instructions,
 ' roll-out and roll-back, and the SOInstaller folder helpers.
 Public Class InstallerTests
     Implements IDisposable

@@ -2,7 +2,7 @@ Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports RALMETEC.Utility.Argument
 
-' U1-U5: the hub's HTML, form, file and path helpers.
+' The hub's HTML, form, file and path helpers.
 Public Class UtilityTests
 
     Private Shared Function Fruit() As DataTable
