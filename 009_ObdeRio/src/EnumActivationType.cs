@@ -13,10 +13,4 @@ namespace ObdeRio
         Type_Click = 3,
         Type_MouseMove = 4,
     }
-
-    /// <summary>
-    /// Not COM-visible; it exists only for managed event subscription.
-    /// </summary>
-    [ComVisible(false)]
-    public delegate void __SODocuments_BeforeClearEventHandler();
 }
