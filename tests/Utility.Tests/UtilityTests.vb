@@ -118,7 +118,8 @@ Public Class UtilityTests
 
     <Fact>
     Public Sub APostedFormComesBackAsHiddenFields()
-        Dim top = AppDomain.CurrentDomain.BaseDirectory
+        Dim here = Path.GetDirectoryName(GetType(UtilityTests).Assembly.Location)
+        Dim top = here
         While Not System.IO.File.Exists(Path.Combine(top, "QuaneDex.sln"))
             top = Path.GetDirectoryName(top.TrimEnd("/"c))
         End While
@@ -126,7 +127,7 @@ Public Class UtilityTests
         free.Start()
         Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
         free.Stop()
-        Dim server = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AspNetHost.exe") & """ """ & Path.Combine(top, "examples", "UtilityPage") & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim server = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(here, "AspNetHost.exe") & """ """ & Path.Combine(top, "examples", "UtilityPage") & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Try
             server.StandardOutput.ReadLine()
             Using client As New Net.WebClient
