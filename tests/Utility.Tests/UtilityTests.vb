@@ -121,7 +121,7 @@ Public Class UtilityTests
         Dim here = Path.GetDirectoryName(GetType(UtilityTests).Assembly.Location)
         Dim top = here
         While Not System.IO.File.Exists(Path.Combine(top, "QuaneDex.sln"))
-            top = Path.GetDirectoryName(top.TrimEnd("/"c))
+            top = Path.GetDirectoryName(top)
         End While
         Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         free.Start()
